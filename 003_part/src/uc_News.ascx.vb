@@ -1,0 +1,4 @@
+Partial Public Class UC_News
+    Inherits System.Web.UI.UserControl
+
+End Class
