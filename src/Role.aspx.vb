@@ -65,8 +65,8 @@ Partial Public Class Role
     ''' so " 0042" becomes "42". Empty, non-numeric or out-of-range text throws.
     ''' </summary>
     Private Shared Function ToRoleID(ByVal value As Object) As String
-        Dim id As Long = Long.Parse(Convert.ToString(value), Globalization.NumberStyles.Integer, Globalization.CultureInfo.InvariantCulture)
-        Return id.ToString(Globalization.CultureInfo.InvariantCulture)
+        Dim id As Long = Long.Parse(Convert.ToString(value), System.Globalization.NumberStyles.Integer, System.Globalization.CultureInfo.InvariantCulture)
+        Return id.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>

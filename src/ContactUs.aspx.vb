@@ -90,7 +90,7 @@ Partial Public Class ContactUs
                 DB.ExecuteSQL(strSql)
                 strMail = String.Format(" Name : {0} <br/> Phone No : {1} <br/> E-Mail : {2} <br/> Subject : {3} <br/> Message : {4} <br/>", Server.HtmlEncode(txtName.Text), Server.HtmlEncode(txtPhoneNo.Text), Server.HtmlEncode(txtEmail.Text), Server.HtmlEncode(txtSubject.Text), Server.HtmlEncode(txtMsg.Value))
 
-                SendMail(txtEmail.Text, getMailFrom(), txtSubject.Text, strMail.ToString(), True, "", "")
+                MarketingLogic.SendMail(txtEmail.Text, getMailFrom(), txtSubject.Text, strMail.ToString(), True, "", "")
                 RefreshForm()
                 aMsgBox(GetResourceItem("ContactUsSubmit.msg"), "")
             End If

@@ -1,0 +1,1 @@
+<%@ Control Inherits="UC_News" %>
