@@ -10,6 +10,10 @@ SITE=${SITE:-$here/src}
 RUN_DIR=${RUN_DIR:-/tmp/telemarket-$HTTP_PORT}
 export MONO_IOMAP=all
 
+if [ "$SITE" = "$here/src" ]; then
+    dotnet build -nologo -v q "$here/src/App.vbproj" || exit 1
+fi
+
 mkdir -p "$RUN_DIR" "$SITE"/images/{upload,service,pageicon,products}
 [ -f "$SITE/App_Data/Marketing.db" ] || sqlite3 "$SITE/App_Data/Marketing.db" < "$SITE/App_Data/Marketing.sql"
 
