@@ -91,7 +91,7 @@ Partial Public Class Appointment
             ddlHour.SelectedValue = "00"
             ddlMinute.SelectedValue = "00"
             ddlOperator.SelectedValue = "0"
-            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", "document.getElementById('AppointmentDate').value='';", True)
+            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show2", "document.getElementById('AppointmentDate').value='';", True)
         Catch ex As Exception
         End Try
     End Sub
@@ -241,7 +241,7 @@ Partial Public Class Appointment
         Dim strsql As String = String.Empty
         Dim appDate As String = String.Empty
         Try
-
+            If Not IsValid Then Exit Sub
             CustID = CType(ViewState("CustID"), String)
             appDate = CommonLogic.Form("AppointmentDate")
 

@@ -67,6 +67,8 @@ Partial Class Client
                 txtCompAdd1.Text = AbsoluteCommon.DB.RSField(dr, "CompAdd1")
                 txtCompAdd2.Text = AbsoluteCommon.DB.RSField(dr, "CompAdd2")
                 txtCompCity.Text = AbsoluteCommon.DB.RSField(dr, "CompCity")
+                txtCompState.Text = AbsoluteCommon.DB.RSField(dr, "CompState")
+                txtCompZip.Text = AbsoluteCommon.DB.RSField(dr, "CompZip")
                 ddlCompCountry.SelectedValue = AbsoluteCommon.DB.RSField(dr, "CompCountry")
 
                 'Contact info

@@ -178,8 +178,8 @@ Partial Class EnquiryInfo
                  " [PE.PostalAddress] AS PostalAddress,[PE.Suburb] AS Suburb,[PE.PostCode] AS PostCode,[PE.State] AS State, " & _
                  " [PF.Name] AS [LikeContact],[PR.Name] AS [ProductsEnquiry],[RF.Name] AS [ReferenceEnquiry],[PE.Comment] AS [Comment] " & _
                  " FROM tblProductEnquiry AS PE,tbl_Master_Preference AS PF,tbl_Master_Product AS PR, tbl_Master_Reference AS RF " & _
-                 " WHERE PE.DelFlg=False AND PE.Like = PF.PreferID AND PE.Like = PR.ProductID " & _
-                 " AND PE.Like = RF.ReferenceID " & _
+                 " WHERE PE.DelFlg=False AND PE.Like = PF.PreferID AND PE.Products = PR.ProductID " & _
+                 " AND PE.Reference = RF.ReferenceID " & _
                  " ORDER BY " & Me.ViewState("EnquirySort").ToString() & " " & Me.ViewState("EnquirySortOrder").ToString()
             gProdEnquiry.DataSource = DB.GetDS(sql, False)
             gProdEnquiry.DataBind()

@@ -139,8 +139,8 @@ Public Class FollowClient
             ddlReference.SelectedValue = "0"
             txtDescription.Value = ""
 
-            ddlHour.SelectedValue = "0"
-            ddlMinute.SelectedValue = "0"
+            ddlHour.SelectedValue = "00"
+            ddlMinute.SelectedValue = "00"
 
             ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", "document.getElementById('ReminderDate').value='';", True)
         Catch ex As Exception

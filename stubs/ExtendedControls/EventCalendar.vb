@@ -8,9 +8,33 @@ Namespace ExtendedControls
     Public Class EventCalendar
         Inherits Calendar
 
+        ' Kept in view state, so the events stay when the month changes on a postback.
         Public Property EventSource() As DataTable
+            Get
+                Return CType(ViewState("EventSource"), DataTable)
+            End Get
+            Set(ByVal value As DataTable)
+                ViewState("EventSource") = value
+            End Set
+        End Property
+
         Public Property EventDateColumnName() As String
+            Get
+                Return CStr(ViewState("EventDateColumnName"))
+            End Get
+            Set(ByVal value As String)
+                ViewState("EventDateColumnName") = value
+            End Set
+        End Property
+
         Public Property EventHeaderColumnName() As String
+            Get
+                Return CStr(ViewState("EventHeaderColumnName"))
+            End Get
+            Set(ByVal value As String)
+                ViewState("EventHeaderColumnName") = value
+            End Set
+        End Property
 
         Protected Overrides Sub OnDayRender(ByVal cell As TableCell, ByVal day As CalendarDay)
             MyBase.OnDayRender(cell, day)
