@@ -132,6 +132,7 @@ Partial Public Class Role
                 aMsgBox("You have not allowed more than 255 characters.", "")
                 Exit Sub
             ElseIf ViewState("Index") = "0" Then
+                If Not IsValid Then Exit Sub
                 strSQL = "INSERT INTO tbl_Master_Roles(RoleName,Description,CreatedBy) VALUES(" & _
                         CommonLogic.SQuote(txtRoleName.Text) & "," & _
                         CommonLogic.SQuote(txtDescription.Value) & "," & _

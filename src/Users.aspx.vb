@@ -67,6 +67,7 @@ Partial Public Class Users
     Protected Sub btnCreate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCreate.Click
         Dim SqlStr As String = String.Empty
         Try
+            If Not IsValid Then Exit Sub
             SqlStr = "INSERT INTO tblUsers([Email],[Password],[Roles],[CreatedBy]) VALUES(" & SQuote(txtEmail.Text) & "," & SQuote(txtPassword.Text) & "," & ToNumericLiteral(ddlRole.SelectedValue) & "," & SQuote(UserID) & ")"
             DB.ExecuteSQL(SqlStr)
             doPaging()

@@ -95,7 +95,11 @@ Public Class Browser
             content.Add(New StringContent(kv.Value), kv.Key)
         Next
         For Each kv In files
-            content.Add(New ByteArrayContent(File.ReadAllBytes(kv.Value)), FieldName(kv.Key), Path.GetFileName(kv.Value))
+            ' A browser names the file's type by its extension.
+            Dim ext As String = Path.GetExtension(kv.Value).TrimStart("."c).ToLower()
+            Dim part As New ByteArrayContent(File.ReadAllBytes(kv.Value))
+            part.Headers.ContentType = New Headers.MediaTypeHeaderValue(If(ext = "txt", "text/plain", If(ext = "gif" OrElse ext = "png" OrElse ext = "jpeg", "image/" & ext, If(ext = "jpg", "image/jpeg", "application/octet-stream"))))
+            content.Add(part, FieldName(kv.Key), Path.GetFileName(kv.Value))
         Next
         Return Take(Client.PostAsync(target, content).Result)
     End Function
