@@ -185,7 +185,6 @@ Partial Public Class Newsletter
 
 
                     Dim smtp As System.Net.Mail.SmtpClient = New SmtpClient("127.0.0.1")
-                    smtp.UseDefaultCredentials = True
                     Try
                         smtp.Send(objMail)
                     Catch smtpEx As Exception
@@ -259,7 +258,7 @@ Partial Public Class Newsletter
 
             treeMain.Nodes.Clear()
             SQLQuery = "SELECT [ID],Subject FROM tblNewsletter" +
-                      " WHERE DelFlg =False AND IsDraft=False ORDER BY Subject ASC"
+                      " WHERE DelFlg =False AND IsDraft=True ORDER BY Subject ASC"
 
             Dim ds As DataSet = DB.GetDS(SQLQuery, False)
 

@@ -224,7 +224,6 @@ Partial Public Class Quotation
                 End If
             Next
             Dim client As System.Net.Mail.SmtpClient = New System.Net.Mail.SmtpClient(MarketingLogic.GetResourceItem("SMTPServer"))
-            client.UseDefaultCredentials = True
             Try
                 ' Send errors are ignored. The stored files are still deleted and the sent message
                 ' is still shown.

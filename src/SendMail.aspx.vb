@@ -239,7 +239,6 @@ Partial Public Class SendMail
 
             Dim smtpServer As New SmtpClient(GetResourceItem("SMTPServer"))
 
-            smtpServer.UseDefaultCredentials = True
             Try
                 smtpServer.Send(objMail)
             Catch ex As Exception

@@ -10,6 +10,14 @@ Namespace Winthusiasm.HtmlEditor
         Public Sub New()
             TextMode = TextBoxMode.MultiLine
         End Sub
+
+        ' Mono's TextBox indents the text after the textarea's leading line break, and the browser
+        ' posts that indent back as part of the text: write both without the indent.
+        Protected Overrides Sub Render(ByVal writer As System.Web.UI.HtmlTextWriter)
+            RenderBeginTag(writer)
+            writer.Write(vbCrLf & System.Web.HttpUtility.HtmlEncode(Text))
+            RenderEndTag(writer)
+        End Sub
     End Class
 
 End Namespace
