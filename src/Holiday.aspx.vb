@@ -156,6 +156,7 @@ Public Class Holiday
     End Sub
     Protected Sub RefreshForm()
         Try
+            ViewState("Index") = "0"
             txtName.Text = ""
             txtDescription.Value = ""
             ' Both lists must contain a "0" item. Otherwise setting SelectedValue throws, and the

@@ -52,7 +52,7 @@ Public Class Reminder
             If rs.Read() Then
                 txtName.Text = AbsoluteCommon.DB.RSField(rs, "Name")
                 txtDescription.Value = AbsoluteCommon.DB.RSField(rs, "Description")
-                dt = AbsoluteCommon.DB.RSFieldDateTime(rs, "ReminderDate")
+                dt = AbsoluteCommon.DB.RSField(rs, "ReminderDate")
                 System.Web.UI.ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", "document.getElementById('ReminderDate').value='" + dt.ToString() + "';", True)
             End If
         Catch ex As Exception
@@ -194,7 +194,7 @@ Public Class Reminder
             ViewState("Index") = "0"
             txtName.Text = ""
             txtDescription.Value = ""
-            System.Web.UI.ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", "document.getElementById('ReminderDate').value='';", True)
+            System.Web.UI.ScriptManager.RegisterStartupScript(Me, Me.GetType(), "reset", "document.getElementById('ReminderDate').value='';", True)
         Catch ex As Exception
 
         End Try
