@@ -52,7 +52,7 @@ Public Class Reminder
             If rs.Read() Then
                 txtName.Text = AbsoluteCommon.DB.RSField(rs, "Name")
                 txtDescription.Value = AbsoluteCommon.DB.RSField(rs, "Description")
-                dt = AbsoluteCommon.DB.RSField(rs, "ReminderDate")
+                dt = AbsoluteCommon.DB.RSFieldDateTime(rs, "ReminderDate")
                 System.Web.UI.ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", "document.getElementById('ReminderDate').value='" + dt.ToString() + "';", True)
             End If
         Catch ex As Exception

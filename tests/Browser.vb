@@ -89,17 +89,26 @@ Public Class Browser
     Private Function PostFields(ByVal fields As Dictionary(Of String, String), ByVal files As Dictionary(Of String, String)) As String
         Dim action As String = WebUtility.HtmlDecode(Regex.Match(Html, "<form [^>]*action=""([^""]*)""").Groups(1).Value)
         Dim target As New Uri(New Uri(Client.BaseAddress, Url), action)
-        If files Is Nothing Then Return Take(Client.PostAsync(target, New FormUrlEncodedContent(fields)).Result)
+        ' The master page's form is multipart: every file input goes along, empty when no file is chosen.
         Dim content As New MultipartFormDataContent()
         For Each kv In fields
             content.Add(New StringContent(kv.Value), kv.Key)
         Next
-        For Each kv In files
+        For Each m As Match In Regex.Matches(Html, "<input\b[^>]*type=""file""[^>]*>")
+            Dim name As String = Attr(m.Value, "name")
+            Dim chosen As String = ""
+            If files IsNot Nothing Then
+                For Each kv In files
+                    If FieldName(kv.Key) = name Then chosen = kv.Value
+                Next
+            End If
             ' A browser names the file's type by its extension.
-            Dim ext As String = Path.GetExtension(kv.Value).TrimStart("."c).ToLower()
-            Dim part As New ByteArrayContent(File.ReadAllBytes(kv.Value))
+            Dim ext As String = Path.GetExtension(chosen).TrimStart("."c).ToLower()
+            Dim part As New ByteArrayContent(If(chosen = "", New Byte() {}, File.ReadAllBytes(chosen)))
             part.Headers.ContentType = New Headers.MediaTypeHeaderValue(If(ext = "txt", "text/plain", If(ext = "gif" OrElse ext = "png" OrElse ext = "jpeg", "image/" & ext, If(ext = "jpg", "image/jpeg", "application/octet-stream"))))
-            content.Add(part, FieldName(kv.Key), Path.GetFileName(kv.Value))
+            part.Headers.ContentDisposition = New Headers.ContentDispositionHeaderValue("form-data") With {
+                .Name = """" & name & """", .FileName = """" & Path.GetFileName(chosen) & """"}
+            content.Add(part)
         Next
         Return Take(Client.PostAsync(target, content).Result)
     End Function

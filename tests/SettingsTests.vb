@@ -158,7 +158,8 @@ Public Class SettingsTests
         Dim value As String = Unique("Strings ")
         Dim grid As String = Regex.Match(b.Html, "[\w$]*\$gMain(?=&#39;)").Value
         b.PostBack(grid, "Edit$0")
-        b.PostBack(grid, "Update$0", Fields("txtResourceValue", value))
+        ' The row's Update link posts back as its own control, as a browser clicks it.
+        b.PostBack(Regex.Match(b.Html, "[\w$]*\$gMain\$ctl\d+\$ctl\d+(?=&#39;,&#39;&#39;)").Value, "", Fields("txtResourceValue", value))
         Assert.Equal(value, Site.Resource("Resources.title"))
         Assert.Contains("<td>" & value & "</td>", b.Html)
         Assert.EndsWith("Marketing :: " & value, Regex.Match(b.Open("Resources.aspx"), "<title>([^<]*)</title>").Groups(1).Value.Trim())

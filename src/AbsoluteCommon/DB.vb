@@ -85,9 +85,10 @@ Namespace Marketing.AbsoluteCommon
             Return If(IsDBNull(value), "", value.ToString())
         End Function
 
-        Public Shared Function RSFieldDateTime(ByVal rs As IDataReader, ByVal fieldName As String) As DateTime
+        ''' <summary>The column as a date in the site's date format, "" for NULL.</summary>
+        Public Shared Function RSFieldDateTime(ByVal rs As IDataReader, ByVal fieldName As String) As String
             Dim value As Object = rs(fieldName)
-            Return If(IsDBNull(value), DateTime.MinValue, Convert.ToDateTime(value))
+            Return If(IsDBNull(value), "", Format(Convert.ToDateTime(value), MarketingLogic.GetMarketingDateFormat()))
         End Function
 
     End Class
