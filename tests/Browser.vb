@@ -113,6 +113,53 @@ Public Class Browser
         Return Take(Client.PostAsync(target, content).Result)
     End Function
 
+    ''' <summary>A dictionary of the pairs: key, value, key, value...</summary>
+    Public Shared Function Fields(ByVal ParamArray pairs() As String) As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)
+        For i As Integer = 0 To pairs.Length - 1 Step 2
+            d(pairs(i)) = pairs(i + 1)
+        Next
+        Return d
+    End Function
+
+    ''' <summary>prefix followed by 8 characters of a new GUID: a name no other test uses.</summary>
+    Public Shared Function Unique(Optional ByVal prefix As String = "") As String
+        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
+    End Function
+
+    ''' <summary>The name of the control whose ID is id (for PostBack), in the first grid row that contains text and such a control.</summary>
+    Public Function InRow(ByVal text As String, ByVal id As String) As String
+        Dim at As Integer = Html.IndexOf(text, StringComparison.Ordinal)
+        While at >= 0
+            Dim start As Integer = Html.LastIndexOf("<tr", at, StringComparison.Ordinal)
+            Dim finish As Integer = Html.IndexOf("</tr>", at, StringComparison.Ordinal)
+            If start >= 0 AndAlso finish >= 0 Then
+                Dim m As Match = Regex.Match(Html.Substring(start, finish - start), "(?:name=""|__doPostBack\(&#39;)([^""&]*\$" & Regex.Escape(id) & ")(?=[""&])")
+                If m.Success Then Return m.Groups(1).Value
+            End If
+            at = Html.IndexOf(text, at + 1, StringComparison.Ordinal)
+        End While
+        Throw New Exception("No " & id & " in a row with " & text)
+    End Function
+
+    ''' <summary>Presses the image button whose ID is id in the grid row that contains text, as a click on the image does.</summary>
+    Public Function ClickInRow(ByVal text As String, ByVal id As String) As String
+        Dim name As String = InRow(text, id)
+        Return Submit("", Fields(name & ".x", "1", name & ".y", "1"))
+    End Function
+
+    ''' <summary>The postback target and argument of the tree node whose text is text.</summary>
+    Public Function Node(ByVal text As String) As Match
+        Return Regex.Match(Html, "__doPostBack\(&#39;([^&]*treeMain)&#39;,&#39;([^&]*)&#39;\)"">" & Regex.Escape(text) & "</a>")
+    End Function
+
+    ''' <summary>Chooses the tree node whose text is text, as a click on it does.</summary>
+    Public Function ChooseNode(ByVal text As String) As String
+        Dim m As Match = Node(text)
+        Assert.True(m.Success, "no tree node " & text)
+        Return PostBack(m.Groups(1).Value, m.Groups(2).Value)
+    End Function
+
     ''' <summary>The text of the alert that the page's aMsgBox registered, "" when none.</summary>
     Public ReadOnly Property Alert() As String
         Get

@@ -7,10 +7,6 @@ Public Class ClientWorkTests
         Me.Site = site
     End Sub
 
-    Private Shared Function NewTag() As String
-        Return Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
     ''' <summary>Adds an operator account; signs the browser in as it when one is given.</summary>
     Private Function NewOperator(ByVal tag As String, Optional ByVal b As Browser = Nothing) As String
         Dim id As String = Site.Sql("INSERT INTO tblUsers(Email,[Password],Roles) VALUES('op" & tag & "@ops.local','pw" & tag & "',1); SELECT last_insert_rowid();")
@@ -21,21 +17,13 @@ Public Class ClientWorkTests
         Return id
     End Function
 
-    ''' <summary>Presses the image button of the grid row holding marker.</summary>
-    Private Shared Sub ClickInRow(ByVal b As Browser, ByVal marker As String, ByVal button As String)
-        Dim row As String = b.Html.Split("<tr").First(Function(r) r.Contains(marker))
-        Dim name As String = Regex.Match(row, "name=""([^""]*\$" & button & ")""").Groups(1).Value
-        Assert.NotEqual("", name)
-        b.Submit("", New Dictionary(Of String, String) From {{name & ".x", "1"}, {name & ".y", "1"}})
-    End Sub
-
     Private Function NewClient(ByVal first As String, Optional ByVal created As String = "") As String
         Return Site.Sql("INSERT INTO tblClient(FirstName,LastName,CompanyName" & If(created = "", "", ",CreatedDt") & ") VALUES('" & first & "','Doe','Co'" & If(created = "", "", ",'" & created & "'") & "); SELECT last_insert_rowid();")
     End Function
 
     <Fact>
     Public Sub HomeShowsOperatorsWorkCalendarsAndAnswersAppointments()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.NewBrowser()
         b.Open("Home.aspx")
         Assert.StartsWith("/SignUp.aspx", b.Url)
@@ -62,9 +50,9 @@ Public Class ClientWorkTests
         Assert.Matches(">15</a><br/>(<font[^>]*>[^<]*</font><br/>)*<font class=""holidayList"">Hol" & tag, html)
         Assert.Matches(">16</a><br/>(<font[^>]*>[^<]*</font><br/>)*<font class=""holidayList"">Rem" & tag, html)
 
-        ClickInRow(b, "Yes" & tag, "imgAccept")
+        b.ClickInRow("Yes" & tag, "imgAccept")
         Assert.Equal(Site.Resource("AcceptAppointment.msg"), b.Alert)
-        ClickInRow(b, "No" & tag, "imgDecline")
+        b.ClickInRow("No" & tag, "imgDecline")
         Assert.Equal(Site.Resource("DeclineAppointment.msg"), b.Alert)
         Assert.Equal("1" & vbLf & "2", Site.Sql("SELECT AppConform FROM tblAppointment WHERE ClientID=" & cid & " ORDER BY AppointmentID"))
         Assert.DoesNotContain("imgAccept", b.Html)
@@ -72,7 +60,7 @@ Public Class ClientWorkTests
 
     <Fact>
     Public Sub ProfileIsCreatedThenUpdatedAndShownAgain()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.NewBrowser()
         Dim uid As String = NewOperator(tag, b)
         Dim country As String = Site.Sql("INSERT INTO tbl_Master_Country(CountryName) VALUES('Land" & tag & "'); SELECT last_insert_rowid();")
@@ -103,7 +91,7 @@ Public Class ClientWorkTests
 
     <Fact>
     Public Sub ClientIsCreatedEditedAndOnceAssignedOpensFollowUpAndAppointment()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.SignedIn()
         b.Open("Client.aspx")
         b.Submit("btnSubmit", New Dictionary(Of String, String) From {{"txtFirstName", "Carl"}, {"txtEmail", "c" & tag & "@x.com"},
@@ -133,7 +121,7 @@ Public Class ClientWorkTests
 
     <Fact>
     Public Sub ClientWithoutNameOrWithBadEmailIsRefused()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.SignedIn()
         b.Open("Client.aspx")
         b.Submit("btnSubmit", New Dictionary(Of String, String) From {{"txtPhoneNo", "555" & tag}})
@@ -145,7 +133,7 @@ Public Class ClientWorkTests
 
     <Fact>
     Public Sub ClientListAssignsHandsOverAndDeletesWithListingsFollowUpsAndAppointments()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim opId As String = NewOperator(tag)
         ' Newest first: a far CreatedDt keeps the client on the first page.
         Dim a As String = NewClient("Ann" & tag, "2999-01-01 00:00:00")
@@ -165,7 +153,7 @@ Public Class ClientWorkTests
         Dim row As String = b.Html.Split("<tr").First(Function(r) r.Contains("value=""" & a & """"))
         Assert.Contains("op" & tag & "@ops.local", row)
 
-        ClickInRow(b, "value=""" & a & """", "imgDelete")
+        b.ClickInRow("value=""" & a & """", "imgDelete")
         Assert.Equal(Site.Resource("DeleteClient.msg"), b.Alert)
         Assert.DoesNotContain("Ann" & tag, b.Html)
         Assert.Equal("1|1|1|1", Site.Sql("SELECT (SELECT min(DelFlg) FROM tblClient WHERE ClientID=" & a & "),(SELECT min(DelFlg) FROM tblClientListing WHERE ClientID=" & a &
@@ -174,7 +162,7 @@ Public Class ClientWorkTests
 
     <Fact>
     Public Sub ClientListRefusesPastCallDateAndNoClientTicked()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim a As String = NewClient("Pat" & tag)
         Dim b As Browser = Site.SignedIn()
         b.Open("ClientList.aspx")
@@ -187,7 +175,7 @@ Public Class ClientWorkTests
 
     <Fact>
     Public Sub ClientListSortsBothWaysAndPages()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         For i As Integer = 0 To 10
             NewClient("~Pg" & tag & i.ToString("00"))
         Next

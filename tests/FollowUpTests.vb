@@ -7,27 +7,11 @@ Public Class FollowUpTests
         Me.Site = site
     End Sub
 
-    Private Shared Function Fields(ByVal ParamArray pairs() As String) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i As Integer = 0 To pairs.Length - 1 Step 2
-            d(pairs(i)) = pairs(i + 1)
-        Next
-        Return d
-    End Function
-
     ''' <summary>A new client assigned to the operator, as ClientList assigns it; returns {ClientID, LogID}.</summary>
     Private Function AssignedClient(ByVal name As String) As String()
         Dim cid As String = Site.Sql("INSERT INTO tblClient(FirstName,LastName,Email,CompanyName,CompState,CompZip,CreatedBy) VALUES('" & name & "','Tester','" & name & "@example.com','" & name & " Ltd','CA','90210',1); SELECT last_insert_rowid()")
         Dim lid As String = Site.Sql("INSERT INTO tblClientListing(LogID,ClientID,OperatorID,CreatedBy) VALUES((SELECT IFNULL(MAX(ID),0)+1 FROM tblClientListing)," & cid & ",1,1); SELECT LogID FROM tblClientListing WHERE ID=last_insert_rowid()")
         Return {cid, lid}
-    End Function
-
-    ''' <summary>The name of the input whose name ends with id, in the grid row that shows text.</summary>
-    Private Shared Function RowButton(ByVal html As String, ByVal text As String, ByVal id As String) As String
-        For Each row As Match In Regex.Matches(html, "<tr>(?:(?!</tr>).)*</tr>", RegexOptions.Singleline)
-            If row.Value.Contains(">" & text & "<") Then Return Regex.Match(row.Value, "name=""([^""]*\$" & id & ")""").Groups(1).Value
-        Next
-        Return ""
     End Function
 
     <Fact>
@@ -39,7 +23,7 @@ Public Class FollowUpTests
         Assert.Contains("value=""Fola Ltd""", html)
         Assert.Contains("value=""90210""", html)
 
-        html = b.Submit("btnSubmit", Fields("txtCity", "Oslo", "ddlReference", rid, "txtDescription", "Wants a demo",
+        html = b.Submit("btnSubmit", Browser.Fields("txtCity", "Oslo", "ddlReference", rid, "txtDescription", "Wants a demo",
                                             "ReminderDate", "2030-01-15", "ddlHour", "10", "ddlMinute", "30"))
         Assert.Equal("Oslo|CA|90210", Site.Sql("SELECT City||'|'||CompState||'|'||CompZip FROM tblClient WHERE ClientID=" & c(0)))
         Assert.Equal(rid & "|Wants a demo|2030-01-15|10:30|1", Site.Sql("SELECT ResponseType||'|'||Description||'|'||ReminderMe||'|'||ReminderTime||'|'||OperatorID FROM tblClientFollow WHERE LogID=" & c(1)))
@@ -63,7 +47,7 @@ Public Class FollowUpTests
         Dim rid As String = Site.Sql("INSERT INTO tbl_Master_ResponseType(ResponseType) VALUES('No Answer Folb'); SELECT last_insert_rowid()")
         Dim b As Browser = Site.SignedIn()
         b.Open("FollowClient.aspx?lid=" & c(1))
-        Dim html As String = b.Submit("btnSubmit", Fields("ddlReference", rid, "txtDescription", "Rang twice"))
+        Dim html As String = b.Submit("btnSubmit", Browser.Fields("ddlReference", rid, "txtDescription", "Rang twice"))
         Assert.Equal("|00:00", Site.Sql("SELECT IFNULL(ReminderMe,'')||'|'||ReminderTime FROM tblClientFollow WHERE LogID=" & c(1)))
         Assert.Contains("<td>No Answer Folb</td><td>Rang twice</td><td></td><td>Site Admin</td>", html)
 
@@ -77,20 +61,20 @@ Public Class FollowUpTests
         Dim c() As String = AssignedClient("Appa")
         Dim b As Browser = Site.SignedIn()
         b.Open("Appointment.aspx?lid=" & c(1))
-        b.Submit("btnSubmit", Fields("txtSubject", "Appa first", "AppointmentDate", "2030-02-01", "ddlHour", "09", "ddlMinute", "15", "ddlOperator", "1"))
+        b.Submit("btnSubmit", Browser.Fields("txtSubject", "Appa first", "AppointmentDate", "2030-02-01", "ddlHour", "09", "ddlMinute", "15", "ddlOperator", "1"))
         Assert.Equal(Site.Resource("CreateAppointment.msg"), b.Alert)
-        Dim html As String = b.Submit("btnSubmit", Fields("txtSubject", "Appa second", "AppointmentDate", "2030-02-02", "ddlHour", "11", "ddlMinute", "45", "ddlOperator", "1"))
+        Dim html As String = b.Submit("btnSubmit", Browser.Fields("txtSubject", "Appa second", "AppointmentDate", "2030-02-02", "ddlHour", "11", "ddlMinute", "45", "ddlOperator", "1"))
         Assert.Equal("Appa first|2030-02-01|09:15|2" & vbLf & "Appa second|2030-02-02|11:45|0",
                      Site.Sql("SELECT Subject||'|'||AppDate||'|'||AppTime||'|'||AppConform FROM tblAppointment WHERE LogID=" & c(1) & " ORDER BY AppointmentID"))
         Assert.Contains("<td>Appa Tester</td><td>Appa second</td><td>2030-02-02 11:45</td><td>Site Admin</td><td>Pending</td><td>Site Admin</td>", html)
         Assert.Contains("<td>Appa first</td><td>2030-02-01 09:15</td><td>Site Admin</td><td>Cancel</td>", html)
 
-        b.PostBack(RowButton(html, "Appa second", "imgAccept"), "")
+        b.PostBack(b.InRow("Appa second", "imgAccept"), "")
         Assert.Equal(Site.Resource("AcceptAppointment.msg"), b.Alert)
         Assert.Equal("1", Site.Sql("SELECT AppConform FROM tblAppointment WHERE Subject='Appa second'"))
 
-        html = b.Submit("btnSubmit", Fields("txtSubject", "Appa third", "AppointmentDate", "2030-02-03", "ddlHour", "12", "ddlOperator", "1"))
-        b.PostBack(RowButton(html, "Appa third", "imgDecline"), "")
+        b.Submit("btnSubmit", Browser.Fields("txtSubject", "Appa third", "AppointmentDate", "2030-02-03", "ddlHour", "12", "ddlOperator", "1"))
+        b.PostBack(b.InRow("Appa third", "imgDecline"), "")
         Assert.Equal(Site.Resource("DeclineAppointment.msg"), b.Alert)
         Assert.Equal("2", Site.Sql("SELECT AppConform FROM tblAppointment WHERE Subject='Appa third'"))
         Assert.Contains("<td>Appa third</td><td>2030-02-03 12:00</td><td>Site Admin</td><td>Cancel</td>", b.Html)
@@ -101,10 +85,10 @@ Public Class FollowUpTests
         Dim c() As String = AssignedClient("Appb")
         Dim b As Browser = Site.SignedIn()
         b.Open("Appointment.aspx?lid=" & c(1))
-        b.Submit("btnSubmit", Fields("txtSubject", "Appb nodate", "ddlHour", "10", "ddlOperator", "1"))
+        b.Submit("btnSubmit", Browser.Fields("txtSubject", "Appb nodate", "ddlHour", "10", "ddlOperator", "1"))
         Assert.Equal("Please provide appointment date.", b.Alert)
 
-        Dim html As String = b.Submit("btnSubmit", Fields("txtSubject", "Appb midnight", "AppointmentDate", "2030-03-01", "ddlHour", "00", "ddlMinute", "00", "ddlOperator", "1"))
+        Dim html As String = b.Submit("btnSubmit", Browser.Fields("txtSubject", "Appb midnight", "AppointmentDate", "2030-03-01", "ddlHour", "00", "ddlMinute", "00", "ddlOperator", "1"))
         Assert.Equal("", b.Alert)
         Assert.Matches("id=""[^""]*valCustMins"" style=""color:Red;"">", html)
         Assert.Equal("0", Site.Sql("SELECT COUNT(*) FROM tblAppointment WHERE LogID=" & c(1)))
@@ -139,12 +123,12 @@ Public Class FollowUpTests
         Assert.Contains("Zzinb00<", b.PostBack(grid, "Page$2"))
 
         b.Open("EnquiryInfo.aspx")
-        b.PostBack(RowButton(b.Html, "Conny Inb", "imgDelete"), "")
+        b.PostBack(b.InRow("Conny Inb", "imgDelete"), "")
         Assert.Equal(Site.Resource("DeleteContactUs.msg"), b.Alert)
         Assert.DoesNotContain("Conny Inb", b.Html)
-        b.PostBack(RowButton(b.Html, "Zzinb05", "imgDelete"), "")
+        b.PostBack(b.InRow("Zzinb05", "imgDelete"), "")
         Assert.Equal(Site.Resource("DeleteProductEnquiry.msg"), b.Alert)
-        b.PostBack(RowButton(b.Html, "Feda Inb", "imgDelete"), "")
+        b.PostBack(b.InRow("Feda Inb", "imgDelete"), "")
         Assert.Equal(Site.Resource("DeleteFeedback.msg"), b.Alert)
         Assert.Equal("1|1|1|1", Site.Sql("SELECT (SELECT DelFlg FROM tblContactUsDetail WHERE [Name]='Conny Inb')||'|'||(SELECT DelFlg FROM tblProductEnquiry WHERE FirstName='Zzinb05')||'|'||DelFlg||'|'||ModifiedBy FROM tblClientFeedback WHERE FirstName='Feda Inb'"))
     End Sub

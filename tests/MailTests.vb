@@ -9,21 +9,9 @@ Public Class MailTests
         Me.Site = site
     End Sub
 
-    Private Shared Function NewTag() As String
-        Return Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
-    Private Shared Function Fields(ByVal ParamArray pairs() As String) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i As Integer = 0 To pairs.Length - 1 Step 2
-            d(pairs(i)) = pairs(i + 1)
-        Next
-        Return d
-    End Function
-
     ''' <summary>A file of the given name and size to upload, keyed by the FileUpload's ID.</summary>
     Private Shared Function Upload(ByVal control As String, ByVal name As String, ByVal size As Integer, Optional ByVal files As Dictionary(Of String, String) = Nothing) As Dictionary(Of String, String)
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "mailtests-" & NewTag())
+        Dim dir As String = Path.Combine(Path.GetTempPath(), Browser.Unique("mailtests-"))
         Directory.CreateDirectory(dir)
         Dim file As String = Path.Combine(dir, name)
         System.IO.File.WriteAllBytes(file, Enumerable.Repeat(CByte(65), size).ToArray())
@@ -31,13 +19,6 @@ Public Class MailTests
         files(control) = file
         Return files
     End Function
-
-    ''' <summary>Chooses the tree node showing text, as a click on it does.</summary>
-    Private Shared Sub ChooseNode(ByVal b As Browser, ByVal text As String)
-        Dim m As Match = Regex.Match(b.Html, "__doPostBack\(&#39;([^&]*treeMain)&#39;,&#39;([^&]*)&#39;\)"">" & Regex.Escape(text) & "<")
-        Assert.True(m.Success, "no tree node " & text)
-        b.PostBack(m.Groups(1).Value, m.Groups(2).Value)
-    End Sub
 
     ''' <summary>The messages in the sink's log with this subject.</summary>
     Private Function Mails(ByVal subject As String) As List(Of String)
@@ -51,20 +32,20 @@ Public Class MailTests
 
     <Fact>
     Public Sub QuotationTemplateIsSavedListedLoadedAndUpdated()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.SignedIn()
         b.Open("Quotation.aspx")
-        b.Submit("btnSave", Fields("txtSubject", "Quote " & tag, "Editor", "<b>Price</b> " & tag, "rbHTML", "1", "txtCC", "qc" & tag & "@example.com"))
+        b.Submit("btnSave", Browser.Fields("txtSubject", "Quote " & tag, "Editor", "<b>Price</b> " & tag, "rbHTML", "1", "txtCC", "qc" & tag & "@example.com"))
         Assert.Equal(Site.Resource("CreateQuotation.msg"), b.Alert)
         Assert.Equal("1", Site.Sql("SELECT IsHTML FROM tbl_Master_Quotation WHERE Subject='Quote " & tag & "'"))
 
-        ChooseNode(b, "Quote " & tag)
+        b.ChooseNode("Quote " & tag)
         Dim form As Dictionary(Of String, String) = b.FormFields()
         Assert.Equal("<b>Price</b> " & tag, form(b.FieldName("Editor")))
         Assert.Equal("qc" & tag & "@example.com", form(b.FieldName("txtCC")))
         Assert.Equal("1", form(b.FieldName("rbHTML")))
 
-        b.Submit("btnSave", Fields("txtSubject", "Quote " & tag & " v2"))
+        b.Submit("btnSave", Browser.Fields("txtSubject", "Quote " & tag & " v2"))
         Assert.Equal(Site.Resource("QuotationUpdate.msg"), b.Alert)
         Assert.Equal("1", Site.Sql("SELECT COUNT(*) FROM tbl_Master_Quotation WHERE Subject LIKE 'Quote " & tag & "%'"))
         ' The body comes back unchanged from the editor (no indent added by the round trip).
@@ -74,7 +55,7 @@ Public Class MailTests
 
     <Fact>
     Public Sub QuotationToClientIsLockedAndMailedWithAttachments()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim client As String = "client" & tag & "@example.com"
         Dim cid As String = Site.Sql("INSERT INTO tblClient(FirstName,LastName,Email) VALUES('Ann','Lee','" & client & "'); SELECT last_insert_rowid();")
         Dim b As Browser = Site.SignedIn()
@@ -83,7 +64,7 @@ Public Class MailTests
         Assert.Matches("<input[^>]*btnSave""[^>]*disabled=""disabled""", b.Html)
 
         ' A posted To is ignored: the quotation goes to the client.
-        b.Submit("btnSubmit", Fields("txtTo", "other" & tag & "@example.com", "txtSubject", "Offer " & tag, "Editor", "Dear client",
+        b.Submit("btnSubmit", Browser.Fields("txtTo", "other" & tag & "@example.com", "txtSubject", "Offer " & tag, "Editor", "Dear client",
                                      "txtCC", "cc" & tag & "@example.com;not-an-address", "txtBCC", "bcc" & tag & "@example.com"),
                  Upload("attachFile1", "price list.txt", 10))
         Assert.Equal(Site.Resource("QuotationSend.msg"), b.Alert)
@@ -97,12 +78,12 @@ Public Class MailTests
 
     <Fact>
     Public Sub QuotationRefusesCcOrBccOver1024Characters()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.SignedIn()
         b.Open("Quotation.aspx")
-        b.Submit("btnSave", Fields("txtSubject", "Long " & tag, "Editor", "x", "txtCC", New String("a"c, 1025)))
+        b.Submit("btnSave", Browser.Fields("txtSubject", "Long " & tag, "Editor", "x", "txtCC", New String("a"c, 1025)))
         Assert.Equal("CC should not be more than 1024 characers.", b.Alert)
-        b.Submit("btnSubmit", Fields("txtTo", "to" & tag & "@example.com", "txtSubject", "Long " & tag, "Editor", "x", "txtCC", "", "txtBCC", New String("a"c, 1025)))
+        b.Submit("btnSubmit", Browser.Fields("txtTo", "to" & tag & "@example.com", "txtSubject", "Long " & tag, "Editor", "x", "txtCC", "", "txtBCC", New String("a"c, 1025)))
         Assert.Equal("BCC should not be more than 1024 characers.", b.Alert)
         Assert.Equal("0", Site.Sql("SELECT (SELECT COUNT(*) FROM tbl_Master_Quotation WHERE Subject='Long " & tag & "') + (SELECT COUNT(*) FROM tblQuotation WHERE Subject='Long " & tag & "')"))
         Assert.Empty(Mails("Long " & tag))
@@ -110,12 +91,12 @@ Public Class MailTests
 
     <Fact>
     Public Sub SendMailSendsWithCcBccAttachmentsAndNamesInvalidAddresses()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.SignedIn()
         b.Open("SendMail.aspx")
         Dim files As Dictionary(Of String, String) = Upload("attachFile", "notes" & tag & ".txt", 100)
         Upload("attachFile4", "big" & tag & ".bin", 512000, files)
-        b.Submit("btnSubmit", Fields("txtTo", "to" & tag & "@example.com", "txtSubject", "Mail " & tag, "Editor", "Hello " & tag,
+        b.Submit("btnSubmit", Browser.Fields("txtTo", "to" & tag & "@example.com", "txtSubject", "Mail " & tag, "Editor", "Hello " & tag,
                                      "txtCC", "cc" & tag & "@example.com;bad-cc", "txtBCC", "bcc" & tag & "@example.com,bad-bcc"), files)
         Assert.Equal(Site.Resource("SendMail.msg") & "<br/> These are the invalid email bad-bcc; bad-cc", b.Alert)
         Dim mail As String = Assert.Single(Mails("Mail " & tag))
@@ -129,15 +110,15 @@ Public Class MailTests
 
     <Fact>
     Public Sub SendMailDraftIsSavedListedLoadedAndUpdated()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.SignedIn()
         b.Open("SendMail.aspx")
-        b.Submit("btnSave", Fields("txtTo", "d" & tag & "@example.com", "txtSubject", "Draft " & tag, "Editor", "Line one" & vbLf & "line two", "txtBCC", "b" & tag & "@example.com"))
+        b.Submit("btnSave", Browser.Fields("txtTo", "d" & tag & "@example.com", "txtSubject", "Draft " & tag, "Editor", "Line one" & vbLf & "line two", "txtBCC", "b" & tag & "@example.com"))
         Assert.Equal(Site.Resource("MailSave.msg"), b.Alert)
 
-        ChooseNode(b, "Draft " & tag)
+        b.ChooseNode("Draft " & tag)
         Assert.Equal("d" & tag & "@example.com", b.FormFields()(b.FieldName("txtTo")))
-        b.Submit("btnSave", Fields("txtSubject", "Draft " & tag & " v2"))
+        b.Submit("btnSave", Browser.Fields("txtSubject", "Draft " & tag & " v2"))
         Assert.Equal(Site.Resource("MailUpdate.msg"), b.Alert)
         Assert.Equal("1|1|b" & tag & "@example.com", Site.Sql("SELECT COUNT(*) || '|' || MAX(IsDraft) || '|' || MAX(BCC) FROM tblMail WHERE Subject LIKE 'Draft " & tag & "%'"))
         Assert.Equal("Line one" & vbLf & "line two", Site.Sql("SELECT Body FROM tblMail WHERE Subject='Draft " & tag & " v2'").Replace(vbCr, ""))
@@ -147,15 +128,15 @@ Public Class MailTests
 
     <Fact>
     Public Sub NewsletterIsSavedListedAndUpdated()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.SignedIn()
         b.Open("Newsletter.aspx")
-        b.Submit("btnSave", Fields("txtSubject", "News " & tag, "Editor", "draft news"))
+        b.Submit("btnSave", Browser.Fields("txtSubject", "News " & tag, "Editor", "draft news"))
         Assert.Equal(Site.Resource("NewsletterSave.msg"), b.Alert)
 
-        ChooseNode(b, "News " & tag)
+        b.ChooseNode("News " & tag)
         Assert.Equal("draft news", b.FormFields()(b.FieldName("Editor")))
-        b.Submit("btnSave", Fields("txtSubject", "News " & tag & " v2", "rbHTML", "1"))
+        b.Submit("btnSave", Browser.Fields("txtSubject", "News " & tag & " v2", "rbHTML", "1"))
         Assert.Equal(Site.Resource("NewsletterUpdate.msg"), b.Alert)
         Assert.Equal("1|1|1", Site.Sql("SELECT COUNT(*) || '|' || MAX(IsDraft) || '|' || MAX(IsHTML) FROM tblNewsletter WHERE Subject LIKE 'News " & tag & "%'"))
         Assert.Contains(">News " & tag & " v2<", b.Html)
@@ -163,11 +144,11 @@ Public Class MailTests
 
     <Fact>
     Public Sub NewsletterIsMailedToEveryLiveSubscriber()
-        Dim tag As String = NewTag()
+        Dim tag As String = Browser.Unique()
         Site.Sql("INSERT INTO tbl_Newsletter_Subscriber(Email,DelFlg) VALUES('r1" & tag & "@example.com',0),('r2" & tag & "@example.com',0),('gone" & tag & "@example.com',1)")
         Dim b As Browser = Site.SignedIn()
         b.Open("Newsletter.aspx")
-        b.Submit("btnSubmit", Fields("txtSubject", "Issue " & tag, "Editor", "Hello readers"), Upload("attachFile2", "flyer" & tag & ".txt", 5))
+        b.Submit("btnSubmit", Browser.Fields("txtSubject", "Issue " & tag, "Editor", "Hello readers"), Upload("attachFile2", "flyer" & tag & ".txt", 5))
         Dim sent As List(Of String) = Mails("Issue " & tag)
         For Each reader As String In {"r1", "r2"}
             Dim mail As String = Assert.Single(sent, Function(m) m.Contains("b'To: " & reader & tag & "@example.com'"))

@@ -7,14 +7,6 @@ Public Class PublicPagesTests
         Me.Site = site
     End Sub
 
-    Private Shared Function Fields(ByVal ParamArray pairs() As String) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i As Integer = 0 To pairs.Length - 1 Step 2
-            d(pairs(i)) = pairs(i + 1)
-        Next
-        Return d
-    End Function
-
     Private Function Count(ByVal table As String, ByVal where As String) As String
         Return Site.Sql("SELECT COUNT(*) FROM " & table & " WHERE " & where)
     End Function
@@ -54,7 +46,7 @@ Public Class PublicPagesTests
     Public Sub ContactUsStoresMailsAndClearsTheForm()
         Dim b As Browser = Site.NewBrowser()
         Assert.Contains(Site.Sql("SELECT Description FROM tbl_Master_StaticPage WHERE [Name]='ContactUs'"), b.Open("ContactUs.aspx"))
-        b.Submit("btnSubmit", Fields("txtName", "Cu Visitor", "txtPhoneNo", "555 0101", "txtEmail", "cu.visitor@example.com",
+        b.Submit("btnSubmit", Browser.Fields("txtName", "Cu Visitor", "txtPhoneNo", "555 0101", "txtEmail", "cu.visitor@example.com",
                                      "txtSubject", "Cu call me", "txtMsg", "Please call me back."))
         Assert.Equal(Site.Resource("ContactUsSubmit.msg"), b.Alert)
         Assert.Equal("Cu Visitor|555 0101|cu.visitor@example.com|Please call me back.",
@@ -67,7 +59,7 @@ Public Class PublicPagesTests
     Public Sub ContactUsRefusesLongMessageAndEmptySubject()
         Dim b As Browser = Site.NewBrowser()
         b.Open("ContactUs.aspx")
-        Dim form As Dictionary(Of String, String) = Fields("txtName", "Cu Long", "txtPhoneNo", "1", "txtEmail", "cu.long@example.com",
+        Dim form As Dictionary(Of String, String) = Browser.Fields("txtName", "Cu Long", "txtPhoneNo", "1", "txtEmail", "cu.long@example.com",
                                                            "txtSubject", "Cu long message", "txtMsg", New String("m"c, 1001))
         b.Submit("btnSubmit", form)
         Assert.Equal("Message length should be not more than 1000 characters", b.Alert)
@@ -95,7 +87,7 @@ Public Class PublicPagesTests
         Dim html As String = b.Open("Feedback.aspx")
         Assert.Contains("<option value=""" & product & """>Fb Widget</option>", html)
         Assert.Contains("<option value=""" & country & """>Fb Land</option>", html)
-        b.Submit("btnSubmit", Fields("txtFirstName", "Fb", "txtLastName", "Rater", "ddlProduct", product, "ddlCountry", country,
+        b.Submit("btnSubmit", Browser.Fields("txtFirstName", "Fb", "txtLastName", "Rater", "ddlProduct", product, "ddlCountry", country,
                                      "ddlRating", "5", "ddlSatisfaction", "4", "ddlQuality", "3", "ddlCosts", "2", "ddlDelivery", "1", "txtComment", "Fb fine"))
         Assert.Equal(Site.Resource("SubmitFeedback.msg"), b.Alert)
         Assert.Equal("5|4|3|2|1|" & product & "|" & country & "|Fb fine",
@@ -107,7 +99,7 @@ Public Class PublicPagesTests
         Site.Sql("INSERT INTO tbl_Master_Product([Name]) VALUES('Fb Names Product'); INSERT INTO tbl_Master_Country(CountryName) VALUES('Fb Names Land')")
         Dim b As Browser = Site.NewBrowser()
         b.Open("Feedback.aspx")
-        Dim lists As Dictionary(Of String, String) = Fields("ddlRating", "3", "txtComment", "Fb names",
+        Dim lists As Dictionary(Of String, String) = Browser.Fields("ddlRating", "3", "txtComment", "Fb names",
             "ddlProduct", Site.Sql("SELECT MAX(ProductID) FROM tbl_Master_Product"), "ddlCountry", Site.Sql("SELECT MAX(CountryID) FROM tbl_Master_Country"))
         Const refused As String = "You should provide either first name and Last name or company name."
         lists("txtFirstName") = "FbOnlyFirst"
@@ -132,7 +124,7 @@ Public Class PublicPagesTests
         Dim html As String = b.Open("Enquiry.aspx")
         Assert.Contains("<option value=""" & ids(0) & """>Eq Demo</option>", html)
         Assert.Contains("<option value=""" & ids(2) & """>Eq Friend</option>", html)
-        Dim form As Dictionary(Of String, String) = Fields("txtFirstName", "Eq", "txtLastName", "Asker", "txtCompanyName", "Eq Co", "txtEmail", "eq@example.com",
+        Dim form As Dictionary(Of String, String) = Browser.Fields("txtFirstName", "Eq", "txtLastName", "Asker", "txtCompanyName", "Eq Co", "txtEmail", "eq@example.com",
             "txtSuburb", "Eq Town", "ddlLike", ids(0), "ddlProducts", ids(1), "ddlReference", ids(2), "txtComments", New String("c"c, 1025))
         b.Submit("btnSubmit", form)
         Assert.Equal("You should not allowed more than 1024 characters.", b.Alert)
@@ -150,13 +142,13 @@ Public Class PublicPagesTests
         Site.Sql("INSERT INTO tblUsers(Email,[Password],Roles) VALUES('fp.user@example.com','Fp-Secret9',1)")
         Dim b As Browser = Site.NewBrowser()
         b.Open("SignUp.aspx")
-        b.Submit("btnForgotPwd", Fields("txtForgotEMail", "fp.user@example.com"))
+        b.Submit("btnForgotPwd", Browser.Fields("txtForgotEMail", "fp.user@example.com"))
         Assert.Equal(Site.Resource("ForgotPwdSent.msg"), b.Alert)
         Dim mail As String = Site.MailLog()
         Assert.Contains("To: fp.user@example.com", mail)
         Assert.Contains("User ID: fp.user@example.com<br/>Password: Fp-Secret9", mail)
 
-        b.Submit("btnForgotPwd", Fields("txtForgotEMail", "fp.nobody@example.com"))
+        b.Submit("btnForgotPwd", Browser.Fields("txtForgotEMail", "fp.nobody@example.com"))
         Assert.Equal(Site.Resource("ForgotPwdNotRegistered.msg"), b.Alert)
         Assert.DoesNotContain("fp.nobody@example.com", Site.MailLog())
     End Sub

@@ -9,58 +9,29 @@ Public Class SettingsTests
         Me.Site = site
     End Sub
 
-    Private Shared Function Fields(ByVal ParamArray pairs() As String) As Dictionary(Of String, String)
-        Dim d As New Dictionary(Of String, String)
-        For i As Integer = 0 To pairs.Length - 1 Step 2
-            d(pairs(i)) = pairs(i + 1)
-        Next
-        Return d
-    End Function
-
-    ''' <summary>The name of the control with this ID in the grid row that shows text.</summary>
-    Private Shared Function InRow(ByVal b As Browser, ByVal text As String, ByVal id As String) As String
-        Dim at As Integer = b.Html.IndexOf(">" & text & "<")
-        Dim row As String = b.Html.Substring(b.Html.LastIndexOf("<tr", at), b.Html.IndexOf("</tr>", at) - b.Html.LastIndexOf("<tr", at))
-        Return Regex.Match(row, "name=""([^""]*\$" & id & ")""").Groups(1).Value
-    End Function
-
-    ''' <summary>The postback target and argument of the tree node whose text is text.</summary>
-    Private Shared Function Node(ByVal b As Browser, ByVal text As String) As Match
-        Return Regex.Match(b.Html, "__doPostBack\(&#39;([^&]*treeMain)&#39;,&#39;([^&]*)&#39;\)"">" & Regex.Escape(text) & "</a>")
-    End Function
-
-    Private Shared Sub SelectNode(ByVal b As Browser, ByVal text As String)
-        Dim m As Match = Node(b, text)
-        b.PostBack(m.Groups(1).Value, m.Groups(2).Value)
-    End Sub
-
-    Private Function Unique(ByVal prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
     <Fact>
     Public Sub HolidayAddListEditDelete()
         Dim b As Browser = Site.SignedIn()
-        Dim name As String = Unique("Hol")
+        Dim name As String = Browser.Unique("Hol")
         b.Open("Holiday.aspx")
-        b.Submit("btnSubmit", Fields("txtName", name, "ddlMonth", "3", "ddlDay", "14", "txtDescription", "spring"))
+        b.Submit("btnSubmit", Browser.Fields("txtName", name, "ddlMonth", "3", "ddlDay", "14", "txtDescription", "spring"))
         Assert.Equal(Site.Resource("CreateHoliday.msg"), b.Alert)
         Assert.Contains("<td>" & name & "</td><td>March, 14</td>", b.Html)
 
-        b.PostBack(InRow(b, name, "imgEdit"), "")
+        b.PostBack(b.InRow(name, "imgEdit"), "")
         Assert.Equal(name, b.FormFields()(b.FieldName("txtName")))
         Assert.Equal("14", b.FormFields()(b.FieldName("ddlDay")))
-        b.Submit("btnSubmit", Fields("txtName", name & "b", "ddlMonth", "12", "ddlDay", "25"))
+        b.Submit("btnSubmit", Browser.Fields("txtName", name & "b", "ddlMonth", "12", "ddlDay", "25"))
         Assert.Equal(Site.Resource("UpdateHoliday.msg"), b.Alert)
         Assert.Contains("<td>" & name & "b</td><td>December, 25</td>", b.Html)
 
         ' After an edit the form is back in add mode: the next save adds a holiday.
-        b.Submit("btnSubmit", Fields("txtName", name & "c", "ddlMonth", "1", "ddlDay", "31"))
+        b.Submit("btnSubmit", Browser.Fields("txtName", name & "c", "ddlMonth", "1", "ddlDay", "31"))
         Assert.Equal(Site.Resource("CreateHoliday.msg"), b.Alert)
         Assert.Equal("12|25", Site.Sql("SELECT MonthName||'|'||DayName FROM tblHoliday WHERE [Name]='" & name & "b'"))
         Assert.Equal("1|31", Site.Sql("SELECT MonthName||'|'||DayName FROM tblHoliday WHERE [Name]='" & name & "c'"))
 
-        b.PostBack(InRow(b, name & "b", "imgDelete"), "")
+        b.PostBack(b.InRow(name & "b", "imgDelete"), "")
         Assert.Equal(Site.Resource("DeleteHoliday.msg"), b.Alert)
         Assert.DoesNotContain(name & "b<", b.Html)
         Assert.Equal("1", Site.Sql("SELECT DelFlg FROM tblHoliday WHERE [Name]='" & name & "b'"))
@@ -69,10 +40,10 @@ Public Class SettingsTests
     <Fact>
     Public Sub HolidayImpossibleDayOfMonthIsRefused()
         Dim b As Browser = Site.SignedIn()
-        Dim name As String = Unique("Bad")
+        Dim name As String = Browser.Unique("Bad")
         b.Open("Holiday.aspx")
         For Each md As String() In {New String() {"2", "30"}, New String() {"11", "31"}}
-            b.Submit("btnSubmit", Fields("txtName", name, "ddlMonth", md(0), "ddlDay", md(1)))
+            b.Submit("btnSubmit", Browser.Fields("txtName", name, "ddlMonth", md(0), "ddlDay", md(1)))
             Assert.Equal("Please check selected day and month.", b.Alert)
         Next
         Assert.Equal("0", Site.Sql("SELECT COUNT(*) FROM tblHoliday WHERE [Name]='" & name & "'"))
@@ -81,28 +52,28 @@ Public Class SettingsTests
     <Fact>
     Public Sub ReminderAddEditDeleteAndDateChecks()
         Dim b As Browser = Site.SignedIn()
-        Dim name As String = Unique("Rem")
+        Dim name As String = Browser.Unique("Rem")
         Dim today As String = DateTime.Today.ToString("yyyy-MM-dd")
         b.Open("Reminder.aspx")
-        b.Submit("btnSubmit", Fields("txtName", name, "ReminderDate", ""))
+        b.Submit("btnSubmit", Browser.Fields("txtName", name, "ReminderDate", ""))
         Assert.Equal("please enter reminder date.", b.Alert)
-        b.Submit("btnSubmit", Fields("txtName", name, "ReminderDate", DateTime.Today.AddDays(-1).ToString("yyyy-MM-dd")))
+        b.Submit("btnSubmit", Browser.Fields("txtName", name, "ReminderDate", DateTime.Today.AddDays(-1).ToString("yyyy-MM-dd")))
         Assert.Equal("Please check your reminder date, It should be current date or future date.", b.Alert)
         Assert.Equal("0", Site.Sql("SELECT COUNT(*) FROM tblReminder WHERE [Name]='" & name & "'"))
 
-        b.Submit("btnSubmit", Fields("txtName", name, "ReminderDate", today, "txtDescription", "call back"))
+        b.Submit("btnSubmit", Browser.Fields("txtName", name, "ReminderDate", today, "txtDescription", "call back"))
         Assert.Equal(Site.Resource("CreatedReminder.msg"), b.Alert)
         Assert.Contains("<td>" & name & "</td><td>" & today & "</td>", b.Html)
 
         ' Editing fills the date box with the stored date, in the site's format.
-        b.PostBack(InRow(b, name, "imgEdit"), "")
+        b.PostBack(b.InRow(name, "imgEdit"), "")
         Assert.Contains("document.getElementById('ReminderDate').value='" & today & "'", b.Html)
-        b.Submit("btnSubmit", Fields("txtName", name & "b", "ReminderDate", today))
+        b.Submit("btnSubmit", Browser.Fields("txtName", name & "b", "ReminderDate", today))
         Assert.Equal(Site.Resource("UpdatedReminder.msg"), b.Alert)
         Assert.Equal(today, Site.Sql("SELECT ReminderDate FROM tblReminder WHERE [Name]='" & name & "b'"))
         Assert.Contains(name & "b", Site.SignedIn().Open("Home.aspx"))
 
-        b.PostBack(InRow(b, name & "b", "imgDelete"), "")
+        b.PostBack(b.InRow(name & "b", "imgDelete"), "")
         Assert.Equal(Site.Resource("DeleteReminder.msg"), b.Alert)
         Assert.Equal("1", Site.Sql("SELECT DelFlg FROM tblReminder WHERE [Name]='" & name & "b'"))
     End Sub
@@ -110,19 +81,19 @@ Public Class SettingsTests
     <Fact>
     Public Sub ServiceWithImageAddEditDeleteAndNonImageRefused()
         Dim dir As String = Directory.CreateTempSubdirectory().FullName
-        Dim image As String = Path.Combine(dir, Unique("svc") & ".gif")
+        Dim image As String = Path.Combine(dir, Browser.Unique("svc") & ".gif")
         File.Copy(Path.Combine(Site.SiteDir, "images", "icon_home.gif"), image)
         Dim text As String = Path.Combine(dir, "notes.txt")
         File.WriteAllText(text, "not an image")
         Dim b As Browser = Site.SignedIn()
-        Dim name As String = Unique("Svc")
+        Dim name As String = Browser.Unique("Svc")
         b.Open("ServiceList.aspx")
 
-        b.Submit("btnSave", Fields("txtName", name), New Dictionary(Of String, String) From {{"ServicePhoto", text}})
+        b.Submit("btnSave", Browser.Fields("txtName", name), New Dictionary(Of String, String) From {{"ServicePhoto", text}})
         Assert.Equal("Not a Image File \n Your File type is : text/plain", b.Alert)
         Assert.Equal("0", Site.Sql("SELECT COUNT(*) FROM tbl_Master_Service WHERE [Name]='" & name & "'"))
 
-        b.Submit("btnSave", Fields("txtName", name, "txtSubTitle", "sub"), New Dictionary(Of String, String) From {{"ServicePhoto", image}})
+        b.Submit("btnSave", Browser.Fields("txtName", name, "txtSubTitle", "sub"), New Dictionary(Of String, String) From {{"ServicePhoto", image}})
         Assert.Equal(Site.Resource("CreateService.msg"), b.Alert)
         Dim url As String = "images/service/" & Path.GetFileName(image)
         Assert.Equal(url, Site.Sql("SELECT ImageURL FROM tbl_Master_Service WHERE [Name]='" & name & "'"))
@@ -130,13 +101,13 @@ Public Class SettingsTests
         Assert.Contains("<img src=""" & url & """ width=""120""", b.Html)
 
         ' A second upload of the same file name is saved under a new name.
-        b.PostBack(InRow(b, name, "imgEdit"), "")
+        b.PostBack(b.InRow(name, "imgEdit"), "")
         Assert.Equal("sub", b.FormFields()(b.FieldName("txtSubTitle")))
-        b.Submit("btnSave", Fields("txtName", name & "b"), New Dictionary(Of String, String) From {{"ServicePhoto", image}})
+        b.Submit("btnSave", Browser.Fields("txtName", name & "b"), New Dictionary(Of String, String) From {{"ServicePhoto", image}})
         Assert.Equal(Site.Resource("UpdateService.msg"), b.Alert)
         Assert.Equal("images/service/1" & Path.GetFileName(image), Site.Sql("SELECT ImageURL FROM tbl_Master_Service WHERE [Name]='" & name & "b'"))
 
-        b.PostBack(InRow(b, name & "b", "imgDelete"), "")
+        b.PostBack(b.InRow(name & "b", "imgDelete"), "")
         Assert.Equal(Site.Resource("DeleteService.msg"), b.Alert)
         Assert.DoesNotContain(name & "b", Site.NewBrowser().Open("Services.aspx"))
     End Sub
@@ -145,21 +116,21 @@ Public Class SettingsTests
     Public Sub ResourcesFilterByLetterAndSearchAndEditInRow()
         Dim b As Browser = Site.SignedIn()
         b.Open("Resources.aspx")
-        SelectNode(b, "H")
+        b.ChooseNode("H")
         Assert.Contains("<td>Holiday.title</td>", b.Html)
         Assert.DoesNotContain("<td>Reminder.title</td>", b.Html)
 
-        b.Submit("btnSearch", Fields("txtSearch", "Resources.tit"))
+        b.Submit("btnSearch", Browser.Fields("txtSearch", "Resources.tit"))
         Assert.DoesNotContain("<td>Resources.title</td>", b.Html)
-        SelectNode(b, "All")
+        b.ChooseNode("All")
         Assert.Contains("<td>Resources.title</td>", b.Html)
         Assert.DoesNotContain("<td>Holiday.title</td>", b.Html)
 
-        Dim value As String = Unique("Strings ")
+        Dim value As String = Browser.Unique("Strings ")
         Dim grid As String = Regex.Match(b.Html, "[\w$]*\$gMain(?=&#39;)").Value
         b.PostBack(grid, "Edit$0")
         ' The row's Update link posts back as its own control, as a browser clicks it.
-        b.PostBack(Regex.Match(b.Html, "[\w$]*\$gMain\$ctl\d+\$ctl\d+(?=&#39;,&#39;&#39;)").Value, "", Fields("txtResourceValue", value))
+        b.PostBack(Regex.Match(b.Html, "[\w$]*\$gMain\$ctl\d+\$ctl\d+(?=&#39;,&#39;&#39;)").Value, "", Browser.Fields("txtResourceValue", value))
         Assert.Equal(value, Site.Resource("Resources.title"))
         Assert.Contains("<td>" & value & "</td>", b.Html)
         Assert.EndsWith("Marketing :: " & value, Regex.Match(b.Open("Resources.aspx"), "<title>([^<]*)</title>").Groups(1).Value.Trim())
@@ -170,9 +141,9 @@ Public Class SettingsTests
         Dim b As Browser = Site.SignedIn()
         b.Open("StaticPage.aspx")
         For Each page As String In Site.Sql("SELECT [Name] FROM tbl_Master_StaticPage WHERE DelFlg=0").Split(ControlChars.Lf)
-            Assert.True(Node(b, page).Success, page)
+            Assert.True(b.Node(page).Success, page)
         Next
-        SelectNode(b, "Home")
+        b.ChooseNode("Home")
         Assert.Equal("Home", b.FormFields()(b.FieldName("txtPageName")))
         Assert.Equal(Site.Sql("SELECT Description FROM tbl_Master_StaticPage WHERE [Name]='Home'"), b.FormFields()(b.FieldName("Editor")))
         Assert.Contains("This is the demo version. you cann't add or edit the content management system.", b.Html)
