@@ -180,20 +180,6 @@ Partial Public Class ClientList
 
         Try
 
-            SQL = "SELECT (Max([ID])+ 1) as MaxLogID FROM tblClientListing "
-            rsCount = DB.GetRS(SQL)
-            If rsCount.Read() Then
-                strLogID = rsCount(0).ToString()
-            Else
-                strLogID = "1"
-            End If
-
-            If String.IsNullOrEmpty(strLogID) Then
-                strLogID = "1"
-            End If
-            rsCount.Dispose()
-            rsCount.Close()
-
             If Not strClientList = "" Then
                 strCallDate = CommonLogic.Form("ReminderDate")
 
@@ -208,6 +194,19 @@ Partial Public Class ClientList
 
                 For intCount = LBound(strArr) To UBound(strArr)
                     If Not Regex.IsMatch(strArr(intCount), "^\s*\d+\s*$") Then Continue For
+                    SQL = "SELECT (Max([ID])+ 1) as MaxLogID FROM tblClientListing "
+                    rsCount = DB.GetRS(SQL)
+                    If rsCount.Read() Then
+                        strLogID = rsCount(0).ToString()
+                    Else
+                        strLogID = "1"
+                    End If
+
+                    If String.IsNullOrEmpty(strLogID) Then
+                        strLogID = "1"
+                    End If
+                    rsCount.Dispose()
+                    rsCount.Close()
                     SQL = "SELECT LogID FROM tblClientListing WHERE ClientID = " & strArr(intCount).ToString() & " AND DelFlg=False AND OverHanded=False"
                     rsCount = DB.GetRS(SQL)
                     If rsCount.Read() Then

@@ -92,10 +92,12 @@ Public Class ClientWorkTests
     <Fact>
     Public Sub ClientIsCreatedEditedAndOnceAssignedOpensFollowUpAndAppointment()
         Dim tag As String = Browser.Unique()
+        Dim ref As String = Site.Sql("INSERT INTO tbl_Master_Reference([Name]) VALUES('Ref" & tag & "'); SELECT last_insert_rowid();")
+        Dim bound As String = Site.Sql("INSERT INTO tbl_Master_BoundType(BoundType) VALUES('Bound" & tag & "'); SELECT last_insert_rowid();")
         Dim b As Browser = Site.SignedIn()
         b.Open("Client.aspx")
         b.Submit("btnSubmit", New Dictionary(Of String, String) From {{"txtFirstName", "Carl"}, {"txtEmail", "c" & tag & "@x.com"},
-                 {"txtCompName", "Co" & tag}, {"txtCompState", "CState"}, {"txtCompZip", "4321"}})
+                 {"txtCompName", "Co" & tag}, {"txtCompState", "CState"}, {"txtCompZip", "4321"}, {"ddlRefType", ref}, {"ddlBoundType", bound}})
         Assert.Equal(Site.Resource("ClientProfileCreate.msg"), b.Alert)
         Dim cid As String = Site.Sql("SELECT ClientID FROM tblClient WHERE Email='c" & tag & "@x.com'")
 
@@ -104,10 +106,12 @@ Public Class ClientWorkTests
         Assert.Equal("Co" & tag, f(b.FieldName("txtCompName")))
         Assert.Equal("CState", f(b.FieldName("txtCompState")))
         Assert.Equal("4321", f(b.FieldName("txtCompZip")))
+        Assert.Equal(ref, f(b.FieldName("ddlRefType")))
+        Assert.Equal(bound, f(b.FieldName("ddlBoundType")))
         Assert.DoesNotContain("btnFollowUp", b.Html)
         b.Submit("btnSubmit", New Dictionary(Of String, String) From {{"txtLastName", "Kent"}})
         Assert.Equal(Site.Resource("ClientProfileUpdate.msg"), b.Alert)
-        Assert.Equal("Carl|Kent|CState|4321", Site.Sql("SELECT FirstName,LastName,CompState,CompZip FROM tblClient WHERE ClientID=" & cid))
+        Assert.Equal("Carl|Kent|CState|4321|" & ref & "|" & bound, Site.Sql("SELECT FirstName,LastName,CompState,CompZip,ReferanceID,BoundType FROM tblClient WHERE ClientID=" & cid))
 
         Dim lid As String = (CLng(cid) + 7000).ToString()
         Site.Sql("INSERT INTO tblClientListing(LogID,ClientID,OperatorID) VALUES(" & lid & "," & cid & ",1)")
@@ -134,24 +138,41 @@ Public Class ClientWorkTests
     <Fact>
     Public Sub ClientListAssignsHandsOverAndDeletesWithListingsFollowUpsAndAppointments()
         Dim tag As String = Browser.Unique()
-        Dim opId As String = NewOperator(tag)
+        Dim ob As Browser = Site.NewBrowser()
+        Dim opId As String = NewOperator(tag, ob)
         ' Newest first: a far CreatedDt keeps the client on the first page.
         Dim a As String = NewClient("Ann" & tag, "2999-01-01 00:00:00")
         Dim c As String = NewClient("Cid" & tag)
+        Dim d As String = NewClient("Dot" & tag)
         Site.Sql("INSERT INTO tblClientListing(LogID,ClientID,OperatorID) VALUES(" & (CLng(a) + 9000) & "," & a & ",1);" &
                  "INSERT INTO tblClientFollow(ClientID,OperatorID,Description) VALUES(" & a & ",1,'f');" &
                  "INSERT INTO tblAppointment(ClientID,Subject,OperatorID) VALUES(" & a & ",'s',1)")
         Dim b As Browser = Site.SignedIn()
         b.Open("ClientList.aspx")
         Dim callOn As String = DateTime.Now.AddDays(3).ToString("yyyy-MM-dd")
-        b.Submit("btnSubmit", New Dictionary(Of String, String) From {{"ddlOperator", opId}, {"chkClient", a & "," & c}, {"ReminderDate", callOn}})
+        b.Submit("btnSubmit", New Dictionary(Of String, String) From {{"ddlOperator", opId}, {"chkClient", a & "," & c & "," & d}, {"ReminderDate", callOn}})
         Assert.Equal("Assign operator successfully.", b.Alert)
         Dim lid As String = (CLng(a) + 9000).ToString()
         Assert.Equal(lid & "|1|1|" & vbLf & lid & "|" & opId & "|0|" & callOn,
                      Site.Sql("SELECT LogID,OperatorID,OverHanded,CallOn FROM tblClientListing WHERE ClientID=" & a & " ORDER BY ID"))
         Assert.Equal(opId & "|" & callOn, Site.Sql("SELECT OperatorID,CallOn FROM tblClientListing WHERE ClientID=" & c & " AND OverHanded=0"))
+        ' Clients assigned together each get a LogID of their own.
+        Dim lidC As String = Site.Sql("SELECT LogID FROM tblClientListing WHERE ClientID=" & c)
+        Dim lidD As String = Site.Sql("SELECT LogID FROM tblClientListing WHERE ClientID=" & d)
+        Assert.Equal(3, New HashSet(Of String)({lid, lidC, lidD}).Count)
         Dim row As String = b.Html.Split("<tr").First(Function(r) r.Contains("value=""" & a & """"))
         Assert.Contains("op" & tag & "@ops.local", row)
+        ' Each opens its own follow-up, and a follow-up marks only its own listing: the other stays to do.
+        Dim rid As String = Site.Sql("INSERT INTO tbl_Master_ResponseType(ResponseType) VALUES('R" & tag & "'); SELECT last_insert_rowid();")
+        ob.Open("Client.aspx?cid=" & d)
+        ob.Submit("btnFollowUp")
+        Assert.Equal("/FollowClient.aspx?lid=" & lidD, ob.Url)
+        Assert.Contains("value=""Dot" & tag & """", ob.Html)
+        ob.Submit("btnSubmit", Browser.Fields("ddlReference", rid, "txtDescription", "Called"))
+        Assert.Equal("0|1", Site.Sql("SELECT group_concat(Status,'|') FROM (SELECT Status FROM tblClientListing WHERE ClientID IN (" & c & "," & d & ") ORDER BY ClientID)"))
+        ob.Open("Home.aspx")
+        Assert.Contains("FollowClient.aspx?lid=" & lidC & "&amp;cid=" & c, ob.Html)
+        Assert.DoesNotContain("cid=" & d & """", ob.Html)
 
         b.ClickInRow("value=""" & a & """", "imgDelete")
         Assert.Equal(Site.Resource("DeleteClient.msg"), b.Alert)
