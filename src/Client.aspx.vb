@@ -78,6 +78,8 @@ Partial Class Client
                 txtState.Text = AbsoluteCommon.DB.RSField(dr, "State")
                 txtZipCode.Text = AbsoluteCommon.DB.RSField(dr, "Zip")
                 ddlCountry.SelectedValue = AbsoluteCommon.DB.RSField(dr, "Country")
+                ddlRefType.SelectedValue = AbsoluteCommon.DB.RSField(dr, "ReferanceID")
+                ddlBoundType.SelectedValue = AbsoluteCommon.DB.RSField(dr, "BoundType")
             End If
         Catch ex As Exception
 

@@ -128,6 +128,8 @@ Public Class FollowClient
                 txtState.Text = DB.RSField(dR, "State")
                 txtZipCode.Text = DB.RSField(dR, "Zip")
                 ddlCountry.SelectedValue = DB.RSField(dR, "Country")
+                ddlRefType.SelectedValue = DB.RSField(dR, "ReferanceID")
+                ddlBoundType.SelectedValue = DB.RSField(dR, "BoundType")
 
             End If
         Catch ex As Exception
