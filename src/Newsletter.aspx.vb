@@ -68,6 +68,7 @@ Partial Public Class Newsletter
             txtCC.Text = ""
             txtBCC.Text = ""
             rbHTML.SelectedValue = "0"
+            ViewState("Index") = "0"
         Catch ex As Exception
 
         End Try

@@ -74,6 +74,7 @@ Partial Public Class SendMail
             txtCC.Value = ""
             txtBCC.Value = ""
             rbHTML.SelectedValue = "0"
+            ViewState("Index") = "0"
         Catch ex As Exception
 
         End Try

@@ -123,6 +123,12 @@ Public Class MailTests
         Assert.Equal("1|1|b" & tag & "@example.com", Site.Sql("SELECT COUNT(*) || '|' || MAX(IsDraft) || '|' || MAX(BCC) FROM tblMail WHERE Subject LIKE 'Draft " & tag & "%'"))
         Assert.Equal("Line one" & vbLf & "line two", Site.Sql("SELECT Body FROM tblMail WHERE Subject='Draft " & tag & " v2'").Replace(vbCr, ""))
         Assert.Contains(">Draft " & tag & " v2<", b.Html)
+        ' After the update the cleared form saves a new draft, beside the updated one.
+        b.Submit("btnSave", Browser.Fields("txtTo", "e" & tag & "@example.com", "txtSubject", "Draft " & tag & " new", "Editor", "Other"))
+        Assert.Equal(Site.Resource("MailSave.msg"), b.Alert)
+        Assert.Equal("Draft " & tag & " v2" & vbLf & "Draft " & tag & " new", Site.Sql("SELECT Subject FROM tblMail WHERE Subject LIKE 'Draft " & tag & "%' ORDER BY MailID"))
+        Assert.Contains(">Draft " & tag & " new<", b.Html)
+        Assert.Contains(">Draft " & tag & " v2<", b.Html)
         Assert.Empty(Mails("Draft " & tag))
     End Sub
 
@@ -139,6 +145,12 @@ Public Class MailTests
         b.Submit("btnSave", Browser.Fields("txtSubject", "News " & tag & " v2", "rbHTML", "1"))
         Assert.Equal(Site.Resource("NewsletterUpdate.msg"), b.Alert)
         Assert.Equal("1|1|1", Site.Sql("SELECT COUNT(*) || '|' || MAX(IsDraft) || '|' || MAX(IsHTML) FROM tblNewsletter WHERE Subject LIKE 'News " & tag & "%'"))
+        Assert.Contains(">News " & tag & " v2<", b.Html)
+        ' After the update the cleared form saves a new newsletter, beside the updated one.
+        b.Submit("btnSave", Browser.Fields("txtSubject", "News " & tag & " new", "Editor", "more news"))
+        Assert.Equal(Site.Resource("NewsletterSave.msg"), b.Alert)
+        Assert.Equal("News " & tag & " v2" & vbLf & "News " & tag & " new", Site.Sql("SELECT Subject FROM tblNewsletter WHERE Subject LIKE 'News " & tag & "%' ORDER BY [ID]"))
+        Assert.Contains(">News " & tag & " new<", b.Html)
         Assert.Contains(">News " & tag & " v2<", b.Html)
     End Sub
 
