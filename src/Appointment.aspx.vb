@@ -264,7 +264,7 @@ Partial Public Class Appointment
             RefreshForm()
             aMsgBox(MarketingLogic.GetResourceItem("CreateAppointment.msg"))
         Catch ex As Exception
-
+            aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"))
         End Try
     End Sub
     Protected Sub btnQuotation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnQuotation.Click

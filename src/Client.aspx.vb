@@ -62,14 +62,14 @@ Partial Class Client
                 txtDesignation.Text = AbsoluteCommon.DB.RSField(dr, "Designation")
                 txtCompPhoneNo.Text = AbsoluteCommon.DB.RSField(dr, "CompPhoneNo")
                 txtCompFaxNo.Text = AbsoluteCommon.DB.RSField(dr, "CompFax")
-                ddlIndType.SelectedValue = AbsoluteCommon.DB.RSField(dr, "IndusType")
+                ddlIndType.SelectedIndex = ddlIndType.Items.IndexOf(ddlIndType.Items.FindByValue(AbsoluteCommon.DB.RSField(dr, "IndusType")))
                 txtURL.Text = AbsoluteCommon.DB.RSField(dr, "CompURL")
                 txtCompAdd1.Text = AbsoluteCommon.DB.RSField(dr, "CompAdd1")
                 txtCompAdd2.Text = AbsoluteCommon.DB.RSField(dr, "CompAdd2")
                 txtCompCity.Text = AbsoluteCommon.DB.RSField(dr, "CompCity")
                 txtCompState.Text = AbsoluteCommon.DB.RSField(dr, "CompState")
                 txtCompZip.Text = AbsoluteCommon.DB.RSField(dr, "CompZip")
-                ddlCompCountry.SelectedValue = AbsoluteCommon.DB.RSField(dr, "CompCountry")
+                ddlCompCountry.SelectedIndex = ddlCompCountry.Items.IndexOf(ddlCompCountry.Items.FindByValue(AbsoluteCommon.DB.RSField(dr, "CompCountry")))
 
                 'Contact info
                 txtHouseNo.Text = AbsoluteCommon.DB.RSField(dr, "HouseNumber")
@@ -77,8 +77,8 @@ Partial Class Client
                 txtCity.Text = AbsoluteCommon.DB.RSField(dr, "City")
                 txtState.Text = AbsoluteCommon.DB.RSField(dr, "State")
                 txtZipCode.Text = AbsoluteCommon.DB.RSField(dr, "Zip")
-                ddlCountry.SelectedValue = AbsoluteCommon.DB.RSField(dr, "Country")
-                ddlRefType.SelectedValue = AbsoluteCommon.DB.RSField(dr, "ReferanceID")
+                ddlCountry.SelectedIndex = ddlCountry.Items.IndexOf(ddlCountry.Items.FindByValue(AbsoluteCommon.DB.RSField(dr, "Country")))
+                ddlRefType.SelectedIndex = ddlRefType.Items.IndexOf(ddlRefType.Items.FindByValue(AbsoluteCommon.DB.RSField(dr, "ReferanceID")))
                 ddlBoundType.SelectedValue = AbsoluteCommon.DB.RSField(dr, "BoundType")
             End If
         Catch ex As Exception
@@ -237,7 +237,7 @@ Partial Class Client
 
             End If
         Catch ex As Exception
-
+            aMsgBox(AbsoluteCommon.MarketingLogic.GetResourceItem("CommonError.msg"), "")
         End Try
     End Sub
 

@@ -240,6 +240,7 @@ Partial Public Class ClientList
                 aMsgBox("Please select atleast one client.", "")
             End If
         Catch ex As Exception
+            aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"), "")
         End Try
     End Sub
 End Class

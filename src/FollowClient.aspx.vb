@@ -41,7 +41,7 @@ Public Class FollowClient
 
             If String.IsNullOrEmpty(CustID.ToString()) Then
                 IntalizeClient()
-                CustID = ViewState("CustID")
+                CustID = Convert.ToString(ViewState("CustID"))
             End If
 
             If CustID.ToString() <> "" Then
@@ -112,7 +112,7 @@ Public Class FollowClient
                 txtDesignation.Text = DB.RSField(dR, "Designation")
                 txtCompPhoneNo.Text = DB.RSField(dR, "CompPhoneNo")
                 txtCompFaxNo.Text = DB.RSField(dR, "CompFax")
-                ddlIndType.SelectedValue = DB.RSField(dR, "IndusType")
+                ddlIndType.SelectedIndex = ddlIndType.Items.IndexOf(ddlIndType.Items.FindByValue(DB.RSField(dR, "IndusType")))
 
                 txtURL.Text = DB.RSField(dR, "CompURL")
                 txtCompAdd1.Text = DB.RSField(dR, "CompAdd1")
@@ -120,15 +120,15 @@ Public Class FollowClient
                 txtCompCity.Text = DB.RSField(dR, "CompCity")
                 txtCompState.Text = DB.RSField(dR, "CompState")
                 txtCompZip.Text = DB.RSField(dR, "CompZip")
-                ddlCompCountry.SelectedValue = DB.RSField(dR, "CompCountry")
+                ddlCompCountry.SelectedIndex = ddlCompCountry.Items.IndexOf(ddlCompCountry.Items.FindByValue(DB.RSField(dR, "CompCountry")))
 
                 txtHouseNo.Text = DB.RSField(dR, "HouseNumber")
                 txtStreetName.Text = DB.RSField(dR, "StreetName")
                 txtCity.Text = DB.RSField(dR, "City")
                 txtState.Text = DB.RSField(dR, "State")
                 txtZipCode.Text = DB.RSField(dR, "Zip")
-                ddlCountry.SelectedValue = DB.RSField(dR, "Country")
-                ddlRefType.SelectedValue = DB.RSField(dR, "ReferanceID")
+                ddlCountry.SelectedIndex = ddlCountry.Items.IndexOf(ddlCountry.Items.FindByValue(DB.RSField(dR, "Country")))
+                ddlRefType.SelectedIndex = ddlRefType.Items.IndexOf(ddlRefType.Items.FindByValue(DB.RSField(dR, "ReferanceID")))
                 ddlBoundType.SelectedValue = DB.RSField(dR, "BoundType")
 
             End If
@@ -220,7 +220,7 @@ Public Class FollowClient
             doPaging()
 
         Catch ex As Exception
-
+            aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"))
         End Try
     End Sub
 
@@ -255,7 +255,7 @@ Public Class FollowClient
                 Dim ReminderTime As String = e.Row.DataItem("ReminderTime").ToString()
 
                 If (ReminderMe.ToString() <> "") Or (ReminderTime <> "00:00") Then
-                    ltrReminder.Text = Format(CDate(ReminderMe.ToString()), MarketingLogic.GetMarketingDateFormat()) + " " + ReminderTime.ToString()
+                    ltrReminder.Text = If(ReminderMe.ToString() <> "", Format(CDate(ReminderMe.ToString()), MarketingLogic.GetMarketingDateFormat()) + " ", "") + ReminderTime.ToString()
                 End If
 
                 SQL = "SELECT ResponseType FROM tbl_Master_ResponseType WHERE DelFlg=False AND ResponseID= " & CLng(ResponseType)

@@ -148,7 +148,7 @@ Public Class Holiday
                 aMsgBox(MarketingLogic.GetResourceItem("UpdateHoliday.msg"))
             End If
         Catch ex As Exception
-
+            aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"))
         End Try
     End Sub
     Protected Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -335,7 +335,7 @@ Partial Class MasterData
                IsImageFileName(CompanyLogo.FileName) AndAlso _
               (CompanyLogo.PostedFile.ContentLength < 512000) Then
 
-                PhotoNM = CompanyLogo.FileName.Split("\"c)(CompanyLogo.FileName.Split("\"c).Length - 1)
+                PhotoNM = System.IO.Path.GetFileName(CompanyLogo.FileName.Split("\"c)(CompanyLogo.FileName.Split("\"c).Length - 1))
                 PhotoURL = "images/pageicon/" & PhotoNM
                 Do While System.IO.File.Exists(Server.MapPath(PhotoURL))
                     PhotoNM = "1" & PhotoNM
@@ -434,7 +434,7 @@ Partial Class MasterData
             End If
 
         Catch ex As Exception
-
+            aMsgBox(GetResourceItem("CommonError.msg"), "")
         End Try
     End Sub
 
@@ -979,7 +979,7 @@ Partial Class MasterData
                IsImageFileName(fileProductImage.FileName) AndAlso _
               (fileProductImage.PostedFile.ContentLength < 512000) Then
 
-                PhotoNM = fileProductImage.FileName.Split("\"c)(fileProductImage.FileName.Split("\"c).Length - 1)
+                PhotoNM = System.IO.Path.GetFileName(fileProductImage.FileName.Split("\"c)(fileProductImage.FileName.Split("\"c).Length - 1))
                 PhotoURL = "images/products/" & PhotoNM
                 Do While System.IO.File.Exists(Server.MapPath(PhotoURL))
                     PhotoNM = "1" & PhotoNM
@@ -1047,7 +1047,7 @@ Partial Class MasterData
             End If
 
         Catch ex As Exception
-
+            aMsgBox(GetResourceItem("CommonError.msg"), "")
         End Try
     End Sub
 
@@ -1571,7 +1571,7 @@ Partial Class MasterData
                IsImageFileName(OurClientLogo.FileName) AndAlso _
               (OurClientLogo.PostedFile.ContentLength < 512000) Then
 
-                PhotoNM = OurClientLogo.FileName.Split("\"c)(OurClientLogo.FileName.Split("\"c).Length - 1)
+                PhotoNM = System.IO.Path.GetFileName(OurClientLogo.FileName.Split("\"c)(OurClientLogo.FileName.Split("\"c).Length - 1))
                 PhotoURL = "images/pageicon/" & PhotoNM
                 Do While System.IO.File.Exists(Server.MapPath(PhotoURL))
                     PhotoNM = "1" & PhotoNM

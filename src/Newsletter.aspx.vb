@@ -141,6 +141,10 @@ Partial Public Class Newsletter
     Protected Sub SendMail(ByVal attchmentPath As String)
         Dim SQL As String = String.Empty
         Dim xEmail As String = String.Empty
+        Dim sendFailed As Boolean = False
+        Dim firstMail As Boolean = True
+        ' A stored name holds no "/", so only a comma before the temp folder separates two paths.
+        Dim attachments As String() = RegularExpressions.Regex.Split(attchmentPath, ",(?=" & RegularExpressions.Regex.Escape(System.IO.Path.GetTempPath()) & ")")
 
 
         Try
@@ -163,20 +167,20 @@ Partial Public Class Newsletter
                     objMail.Body = Editor.Text
 
                     strBCC = txtBCC.Text
-                    If (strBCC.Length > 0) Then
+                    If (strBCC.Length > 0 AndAlso firstMail) Then
                         For Each bccAddress As String In strBCC.Split(","c, ";"c)
                             objMail.Bcc.Add(New MailAddress(bccAddress))
                         Next
                     End If
                     strCC = txtCC.Text
-                    If (strCC.Length > 0) Then
+                    If (strCC.Length > 0 AndAlso firstMail) Then
                         For Each ccAddress As String In strCC.Split(","c, ";"c)
                             objMail.CC.Add(New MailAddress(ccAddress))
                         Next
                     End If
 
 
-                    For Each strAttchmnt As String In attchmentPath.Split(","c, ";"c)
+                    For Each strAttchmnt As String In attachments
                         If strAttchmnt.ToString() <> "" Then
                             Dim attachment As System.Net.Mail.Attachment
                             attachment = New System.Net.Mail.Attachment(strAttchmnt)
@@ -189,9 +193,12 @@ Partial Public Class Newsletter
                     Try
                         smtp.Send(objMail)
                     Catch smtpEx As Exception
-
+                        sendFailed = True
+                        objMail.Dispose()
+                        Continue While
                     End Try
                     objMail.Dispose()
+                    firstMail = False
 
                     SQL = " INSERT INTO tblNewsletter([Subject],[Body],[Sender],[To],[CC],[BCC],[IsHTML],[CreatedBy]) VALUES  (" &
                           CommonLogic.SQuote(txtSubject.Text) & ", " &
@@ -208,15 +215,22 @@ Partial Public Class Newsletter
 
                 End While
 
-                For Each strAttchmnt As String In attchmentPath.Split(","c, ";"c)
+                For Each strAttchmnt As String In attachments
                     If strAttchmnt.ToString() <> "" Then
                         File.Delete(strAttchmnt)
                         Directory.Delete(System.IO.Path.GetDirectoryName(strAttchmnt))
                     End If
                 Next
+                If sendFailed Then aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"))
             End Using
         Catch ex As Exception
-
+            aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"))
+            For Each strAttchmnt As String In attachments
+                If strAttchmnt.ToString() <> "" AndAlso File.Exists(strAttchmnt) Then
+                    File.Delete(strAttchmnt)
+                    Directory.Delete(System.IO.Path.GetDirectoryName(strAttchmnt))
+                End If
+            Next
         End Try
     End Sub
 

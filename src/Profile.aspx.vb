@@ -121,7 +121,7 @@ Partial Class Profile
                 aMsgBox(GetResourceItem("ProfileCreated.msg"), "")
             End If
         Catch ex As Exception
-
+            aMsgBox(GetResourceItem("CommonError.msg"), "")
         End Try
     End Sub
 

@@ -158,8 +158,7 @@ Partial Public Class Quotation
                     attString = path
                 End If
             End If
-            ' SendQuotation catches every exception, so the log insert below runs whether or not
-            ' the mail went out.
+            ' SendQuotation throws when the mail did not go out, so the log insert below is skipped.
             SendQuotation(attString)
             strPSSQL = " INSERT INTO tblQuotation([To],[CC],[BCC],[Subject],[Body],[Sender],[IsHTML],[CreatedBy]) VALUES( " & CommonLogic.SQuote(txtTo.Text) & "," & CommonLogic.SQuote(txtCC.Value) & ", " & CommonLogic.SQuote(txtBCC.Value) & ", " & CommonLogic.SQuote(txtSubject.Text) & ", " & CommonLogic.SQuote(Editor.Text) & "," & CommonLogic.SQuote(txtSender.Text) & ",  " & rbHTML.SelectedValue & ", " & CommonLogic.SQuote(UserID) & " )"
             DB.ExecuteSQL(strPSSQL)
@@ -177,10 +176,11 @@ Partial Public Class Quotation
             msg = New System.Net.Mail.MailMessage
             Dim ccStr As String = String.Empty
             Dim bccStr As String = String.Empty
+            Dim sendError As Exception = Nothing
             Try
                 msg = New MailMessage(txtSender.Text, txtTo.Text)
             Catch fEx As FormatException
-
+                sendError = fEx
             End Try
             ' CBool accepts "0" or "1" here, and the same value is written unquoted into the SQL,
             ' so rbHTML values must stay numeric.
@@ -225,11 +225,10 @@ Partial Public Class Quotation
             Next
             Dim client As System.Net.Mail.SmtpClient = New System.Net.Mail.SmtpClient(MarketingLogic.GetResourceItem("SMTPServer"))
             Try
-                ' Send errors are ignored. The stored files are still deleted and the sent message
-                ' is still shown.
-                client.Send(msg)
+                ' A rejected address or send is kept until the stored files are deleted, then thrown.
+                If sendError Is Nothing Then client.Send(msg)
             Catch inEx As Exception
-
+                sendError = inEx
             End Try
             ' Disposing the message closes the open attachment files, so it must come before the
             ' File.Delete loop below, or the deletes fail.
@@ -239,9 +238,11 @@ Partial Public Class Quotation
                     File.Delete(Server.MapPath(filePath))
                 End If
             Next
+            If sendError IsNot Nothing Then Throw sendError
             aMsgBox(MarketingLogic.GetResourceItem("QuotationSend.msg"))
         Catch ex As Exception
-
+            aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"))
+            Throw
         End Try
     End Sub
     Protected Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click

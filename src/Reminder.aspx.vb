@@ -151,7 +151,7 @@ Public Class Reminder
                 Exit Sub
             End If
             Dim reminderDt As DateTime
-            If (DateTime.TryParse(rDate.ToString(), reminderDt) AndAlso reminderDt.Date < System.DateTime.Today) Then
+            If (Not DateTime.TryParse(rDate.ToString(), reminderDt) OrElse reminderDt.Date < System.DateTime.Today) Then
                 aMsgBox("Please check your reminder date, It should be current date or future date.")
                 Exit Sub
             End If
@@ -183,7 +183,7 @@ Public Class Reminder
                 aMsgBox(AbsoluteCommon.MarketingLogic.GetResourceItem("UpdatedReminder.msg"))
             End If
         Catch ex As Exception
-
+            aMsgBox(AbsoluteCommon.MarketingLogic.GetResourceItem("CommonError.msg"), "")
         End Try
     End Sub
     ''' <summary>

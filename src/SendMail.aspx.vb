@@ -95,7 +95,7 @@ Partial Public Class SendMail
             'Check for Attachments if provided
             If (attachFile.FileName.Length > 0) Then
                 If (attachFile.PostedFile.ContentLength < 512000) Then
-                    shortFileName = attachFile.FileName.Split("\"c)(attachFile.FileName.Split("\"c).Length - 1)
+                    shortFileName = Path.GetFileName(attachFile.FileName.Split("\"c)(attachFile.FileName.Split("\"c).Length - 1))
                     filename = "images/upload/" & shortFileName
                     While (File.Exists(Server.MapPath(filename)))
                         shortFileName = "1" & shortFileName
@@ -108,7 +108,7 @@ Partial Public Class SendMail
 
             If (attachFile1.FileName.Length > 0) Then
                 If (attachFile1.PostedFile.ContentLength < 512000) Then
-                    shortFileName = attachFile1.FileName.Split("\"c)(attachFile1.FileName.Split("\"c).Length - 1)
+                    shortFileName = Path.GetFileName(attachFile1.FileName.Split("\"c)(attachFile1.FileName.Split("\"c).Length - 1))
                     filename = "images/upload/" & shortFileName
                     While (File.Exists(Server.MapPath(filename)))
                         shortFileName = "1" & shortFileName
@@ -125,7 +125,7 @@ Partial Public Class SendMail
 
             If (attachFile2.FileName.Length > 0) Then
                 If (attachFile2.PostedFile.ContentLength < 512000) Then
-                    shortFileName = attachFile2.FileName.Split("\"c)(attachFile2.FileName.Split("\"c).Length - 1)
+                    shortFileName = Path.GetFileName(attachFile2.FileName.Split("\"c)(attachFile2.FileName.Split("\"c).Length - 1))
                     filename = "images/upload/" & shortFileName
                     While (File.Exists(Server.MapPath(filename)))
                         shortFileName = "1" & shortFileName
@@ -142,7 +142,7 @@ Partial Public Class SendMail
 
             If (attachFile3.FileName.Length > 0) Then
                 If (attachFile3.PostedFile.ContentLength < 512000) Then
-                    shortFileName = attachFile3.FileName.Split("\"c)(attachFile3.FileName.Split("\"c).Length - 1)
+                    shortFileName = Path.GetFileName(attachFile3.FileName.Split("\"c)(attachFile3.FileName.Split("\"c).Length - 1))
                     filename = "images/upload/" & shortFileName
                     While (File.Exists(Server.MapPath(filename)))
                         shortFileName = "1" & shortFileName
@@ -159,7 +159,7 @@ Partial Public Class SendMail
 
             If (attachFile4.FileName.Length > 0) Then
                 If (attachFile4.PostedFile.ContentLength < 512000) Then
-                    shortFileName = attachFile4.FileName.Split("\"c)(attachFile4.FileName.Split("\"c).Length - 1)
+                    shortFileName = Path.GetFileName(attachFile4.FileName.Split("\"c)(attachFile4.FileName.Split("\"c).Length - 1))
                     filename = "images/upload/" & shortFileName
                     While (File.Exists(Server.MapPath(filename)))
                         shortFileName = "1" & shortFileName
@@ -195,13 +195,14 @@ Partial Public Class SendMail
         Dim invalidEmail As New StringBuilder()
 
         Dim strQuery As String = String.Empty
+        Dim sendError As Exception = Nothing
 
         Try
 
             Try
                 objMail = New MailMessage(txtSender.Text, txtTo.Text)
             Catch ex As FormatException
-
+                sendError = ex
             End Try
 
             objMail.IsBodyHtml = CBool(rbHTML.SelectedValue.ToString)
@@ -231,7 +232,8 @@ Partial Public Class SendMail
                 Next
             End If
 
-            For Each attach As String In attchmentPath.Split(","c, ";"c)
+            ' A stored name holds no "/", so only a comma before "images/upload/" separates two paths.
+            For Each attach As String In RegularExpressions.Regex.Split(attchmentPath, ",(?=images/upload/)")
                 If (attach.ToString <> "") Then
                     Dim attachment As Attachment = New Attachment(Server.MapPath(attach))
                     objMail.Attachments.Add(attachment)
@@ -241,19 +243,19 @@ Partial Public Class SendMail
             Dim smtpServer As New SmtpClient(GetResourceItem("SMTPServer"))
 
             Try
-                smtpServer.Send(objMail)
+                If sendError Is Nothing Then smtpServer.Send(objMail)
             Catch ex As Exception
-
+                sendError = ex
             End Try
 
             objMail.Dispose()
 
-            For Each attach As String In attchmentPath.Split(","c, ";"c)
+            For Each attach As String In RegularExpressions.Regex.Split(attchmentPath, ",(?=images/upload/)")
                 If (attach.ToString <> "") Then
                     File.Delete(Server.MapPath(attach))
                 End If
             Next
-
+            If sendError IsNot Nothing Then Throw sendError
 
             strQuery = " INSERT INTO tblMail([To],[CC],[BCC],[Subject],[Body],[Sender],[IsHTML],[CreatedBy]) VALUES  (" & SQuote(txtTo.Text) & "," & SQuote(txtCC.Value) & ", " & SQuote(txtBCC.Value) & ",  " & SQuote(txtSubject.Text) & ", " & SQuote(Editor.Text) & "," & SQuote(txtSender.Text) & ", " & SQuote(rbHTML.SelectedValue) & "," & SQuote(UserID) & " ) "
 
@@ -267,7 +269,8 @@ Partial Public Class SendMail
             End If
 
         Catch ex As Exception
-
+            aMsgBox(GetResourceItem("CommonError.msg"))
+            Throw
         End Try
     End Sub
 
@@ -302,7 +305,7 @@ Partial Public Class SendMail
             RefreshForm()
 
         Catch ex As Exception
-
+            aMsgBox(GetResourceItem("CommonError.msg"))
         End Try
     End Sub
 

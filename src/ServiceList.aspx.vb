@@ -108,7 +108,7 @@ Partial Public Class ServiceList
 
             End If
         Catch ex As Exception
-
+            aMsgBox(AbsoluteCommon.MarketingLogic.GetResourceItem("CommonError.msg"))
         End Try
     End Sub
     Protected Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -97,7 +97,7 @@ Partial Class SignUp
 
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub

@@ -69,7 +69,7 @@ Partial Public Class UC_followerlist
                 Dim ReminderTime As String = e.Row.DataItem("ReminderTime").ToString
                 ' The reminder is shown when either a date is present or the time is not "00:00".
                 If ReminderMe.ToString <> "" Or ReminderTime <> "00:00" Then
-                    ltrReminder.Text = Format(CDate(ReminderMe.ToString), MarketingLogic.GetMarketingDateFormat()) & " " & ReminderTime.ToString
+                    ltrReminder.Text = If(ReminderMe.ToString <> "", Format(CDate(ReminderMe.ToString), MarketingLogic.GetMarketingDateFormat()) & " ", "") & ReminderTime.ToString
                 End If
                 ' Each data row runs three lookups, for client, response type and operator.
                 strSQL = "SELECT FirstName,LastName,Email,CompanyName FROM tblClient WHERE DelFlg=False AND ClientID= " & ClientID
