@@ -189,6 +189,8 @@ Public Class ClientWorkTests
         b.Open("ClientList.aspx")
         b.Submit("btnSubmit", New Dictionary(Of String, String) From {{"ddlOperator", "1"}, {"chkClient", a}, {"ReminderDate", DateTime.Now.AddDays(-1).ToString("yyyy-MM-dd")}})
         Assert.Equal("Please enter current date or future date.", b.Alert)
+        b.Submit("btnSubmit", New Dictionary(Of String, String) From {{"ddlOperator", "1"}, {"chkClient", a}, {"ReminderDate", "next week"}})
+        Assert.Equal(Site.Resource("CommonError.msg"), b.Alert)
         Assert.Equal("0", Site.Sql("SELECT count(*) FROM tblClientListing WHERE ClientID=" & a))
         b.Submit("btnSubmit", New Dictionary(Of String, String) From {{"ddlOperator", "1"}})
         Assert.Equal("Please select atleast one client.", b.Alert)

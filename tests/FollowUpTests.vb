@@ -55,6 +55,13 @@ Public Class FollowUpTests
         Dim html As String = b.Submit("btnSubmit", Browser.Fields("ddlReference", rid, "txtDescription", "Rang twice"))
         Assert.Equal("|00:00", Site.Sql("SELECT IFNULL(ReminderMe,'')||'|'||ReminderTime FROM tblClientFollow WHERE LogID=" & c(1)))
         Assert.Contains("<td>No Answer Folb</td><td>Rang twice</td><td></td><td>Site Admin</td>", html)
+        ' A time without a date is listed as it is, on this page and on Home's follow-up list.
+        html = b.Submit("btnSubmit", Browser.Fields("ddlReference", rid, "txtDescription", "Rang at ten", "ddlHour", "10"))
+        Assert.Contains("<td>No Answer Folb</td><td>Rang at ten</td><td>10:00</td><td>Site Admin</td>", html)
+        Assert.Contains("<td>Folb Tester</td><td>No Answer Folb</td><td>Rang at ten</td><td>Site Admin</td><td>10:00</td>", b.Open("Home.aspx"))
+        ' A log ID that matches no listing opens an empty form.
+        b.Open("FollowClient.aspx?lid=999999")
+        Assert.Contains("btnSubmit", b.Html)
 
         Dim anonymous As Browser = Site.NewBrowser()
         anonymous.Open("FollowClient.aspx?lid=" & c(1))
@@ -97,6 +104,9 @@ Public Class FollowUpTests
         Assert.Equal("", b.Alert)
         Assert.Matches("id=""[^""]*valCustMins"" style=""color:Red;"">", html)
         Assert.Equal("0", Site.Sql("SELECT COUNT(*) FROM tblAppointment WHERE LogID=" & c(1)))
+        b.Open("Appointment.aspx?lid=999999")
+        b.Submit("btnSubmit", Browser.Fields("txtSubject", "Appb none", "AppointmentDate", "2030-03-01", "ddlHour", "10", "ddlOperator", "1"))
+        Assert.Equal(Site.Resource("CommonError.msg"), b.Alert)
 
         b.Open("Appointment.aspx")
         Assert.StartsWith("/Home.aspx", b.Url)

@@ -77,7 +77,7 @@ Public Class MailTests
     End Sub
 
     <Fact>
-    Public Sub QuotationRefusesCcOrBccOver1024Characters()
+    Public Sub QuotationRefusesCcOrBccOver1024CharactersAndAMalformedTo()
         Dim tag As String = Browser.Unique()
         Dim b As Browser = Site.SignedIn()
         b.Open("Quotation.aspx")
@@ -87,6 +87,12 @@ Public Class MailTests
         Assert.Equal("BCC should not be more than 1024 characers.", b.Alert)
         Assert.Equal("0", Site.Sql("SELECT (SELECT COUNT(*) FROM tbl_Master_Quotation WHERE Subject='Long " & tag & "') + (SELECT COUNT(*) FROM tblQuotation WHERE Subject='Long " & tag & "')"))
         Assert.Empty(Mails("Long " & tag))
+        ' A malformed To is neither sent nor logged, and says so.
+        b.Submit("btnSubmit", Browser.Fields("txtTo", "to at " & tag, "txtSubject", "Bad " & tag, "Editor", "x", "txtBCC", "b" & tag & "@example.com"), Upload("attachFile", "bad.txt", 5))
+        Assert.Equal(Site.Resource("CommonError.msg"), b.Alert)
+        Assert.Equal("0", Site.Sql("SELECT COUNT(*) FROM tblQuotation WHERE Subject='Bad " & tag & "'"))
+        Assert.Empty(Mails("Bad " & tag))
+        Assert.Equal(0, StoredUploads())
     End Sub
 
     <Fact>
@@ -96,15 +102,24 @@ Public Class MailTests
         b.Open("SendMail.aspx")
         Dim files As Dictionary(Of String, String) = Upload("attachFile", "notes" & tag & ".txt", 100)
         Upload("attachFile4", "big" & tag & ".bin", 512000, files)
+        Upload("attachFile2", "terms, prices" & tag & ".txt", 10, files)
         b.Submit("btnSubmit", Browser.Fields("txtTo", "to" & tag & "@example.com", "txtSubject", "Mail " & tag, "Editor", "Hello " & tag,
                                      "txtCC", "cc" & tag & "@example.com;bad-cc", "txtBCC", "bcc" & tag & "@example.com,bad-bcc"), files)
         Assert.Equal(Site.Resource("SendMail.msg") & "<br/> These are the invalid email bad-bcc; bad-cc", b.Alert)
         Dim mail As String = Assert.Single(Mails("Mail " & tag))
         Assert.Contains("b'Cc: cc" & tag & "@example.com'", mail)
         Assert.Contains("filename=notes" & tag & ".txt", mail)
+        Assert.Contains("terms, prices" & tag & ".txt", mail)
         ' Files of 512000 bytes or more are left out.
         Assert.DoesNotContain("big" & tag, mail)
         Assert.Equal("0|bcc" & tag & "@example.com,bad-bcc", Site.Sql("SELECT IsDraft || '|' || BCC FROM tblMail WHERE Subject='Mail " & tag & "'"))
+        Assert.Equal(0, StoredUploads())
+        ' A malformed To is neither sent nor logged, and the form stays filled.
+        b.Submit("btnSubmit", Browser.Fields("txtTo", "to at " & tag, "txtSubject", "Bad " & tag, "Editor", "x", "txtCC", "cc" & tag & "@example.com"), Upload("attachFile", "bad.txt", 5))
+        Assert.Equal(Site.Resource("CommonError.msg"), b.Alert)
+        Assert.Equal("Bad " & tag, b.FormFields()(b.FieldName("txtSubject")))
+        Assert.Equal("0", Site.Sql("SELECT COUNT(*) FROM tblMail WHERE Subject='Bad " & tag & "'"))
+        Assert.Empty(Mails("Bad " & tag))
         Assert.Equal(0, StoredUploads())
     End Sub
 
@@ -160,14 +175,20 @@ Public Class MailTests
         Site.Sql("INSERT INTO tbl_Newsletter_Subscriber(Email,DelFlg) VALUES('r1" & tag & "@example.com',0),('r2" & tag & "@example.com',0),('gone" & tag & "@example.com',1)")
         Dim b As Browser = Site.SignedIn()
         b.Open("Newsletter.aspx")
-        b.Submit("btnSubmit", Browser.Fields("txtSubject", "Issue " & tag, "Editor", "Hello readers"), Upload("attachFile2", "flyer" & tag & ".txt", 5))
+        b.Submit("btnSubmit", Browser.Fields("txtSubject", "Issue " & tag, "Editor", "Hello readers", "txtCC", "cc" & tag & "@example.com"), Upload("attachFile2", "flyer, " & tag & ".txt", 5))
         Dim sent As List(Of String) = Mails("Issue " & tag)
         For Each reader As String In {"r1", "r2"}
             Dim mail As String = Assert.Single(sent, Function(m) m.Contains("b'To: " & reader & tag & "@example.com'"))
-            Assert.Contains("filename=flyer" & tag & ".txt", mail)
+            Assert.Contains("flyer, " & tag & ".txt", mail)
         Next
         Assert.DoesNotContain(sent, Function(m) m.Contains("gone" & tag))
+        ' The CC gets one copy, not one a subscriber.
+        Assert.Single(sent, Function(m) m.Contains("b'Cc: cc" & tag & "@example.com'"))
         ' One log row per mailed subscriber, none for the one who left.
         Assert.Equal("2|0", Site.Sql("SELECT COUNT(*) || '|' || MAX(IsDraft) FROM tblNewsletter WHERE Subject='Issue " & tag & "' AND [To] LIKE '%" & tag & "@example.com'"))
+        ' A malformed CC stops the mailing and says so.
+        b.Submit("btnSubmit", Browser.Fields("txtSubject", "Bad " & tag, "Editor", "x", "txtCC", "cc at " & tag))
+        Assert.Equal(Site.Resource("CommonError.msg"), b.Alert)
+        Assert.Empty(Mails("Bad " & tag))
     End Sub
 End Class

@@ -59,6 +59,8 @@ Public Class SettingsTests
         Assert.Equal("please enter reminder date.", b.Alert)
         b.Submit("btnSubmit", Browser.Fields("txtName", name, "ReminderDate", DateTime.Today.AddDays(-1).ToString("yyyy-MM-dd")))
         Assert.Equal("Please check your reminder date, It should be current date or future date.", b.Alert)
+        b.Submit("btnSubmit", Browser.Fields("txtName", name, "ReminderDate", "next week"))
+        Assert.Equal("Please check your reminder date, It should be current date or future date.", b.Alert)
         Assert.Equal("0", Site.Sql("SELECT COUNT(*) FROM tblReminder WHERE [Name]='" & name & "'"))
 
         b.Submit("btnSubmit", Browser.Fields("txtName", name, "ReminderDate", today, "txtDescription", "call back"))
