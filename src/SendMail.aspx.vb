@@ -196,6 +196,8 @@ Partial Public Class SendMail
 
         Dim strQuery As String = String.Empty
         Dim sendError As Exception = Nothing
+        ' A stored name holds no "/", so only a comma before "images/upload/" separates two paths.
+        Dim attachments As String() = RegularExpressions.Regex.Split(attchmentPath, ",(?=images/upload/)")
 
         Try
 
@@ -232,8 +234,7 @@ Partial Public Class SendMail
                 Next
             End If
 
-            ' A stored name holds no "/", so only a comma before "images/upload/" separates two paths.
-            For Each attach As String In RegularExpressions.Regex.Split(attchmentPath, ",(?=images/upload/)")
+            For Each attach As String In attachments
                 If (attach.ToString <> "") Then
                     Dim attachment As Attachment = New Attachment(Server.MapPath(attach))
                     objMail.Attachments.Add(attachment)
@@ -250,7 +251,7 @@ Partial Public Class SendMail
 
             objMail.Dispose()
 
-            For Each attach As String In RegularExpressions.Regex.Split(attchmentPath, ",(?=images/upload/)")
+            For Each attach As String In attachments
                 If (attach.ToString <> "") Then
                     File.Delete(Server.MapPath(attach))
                 End If
