@@ -51,9 +51,9 @@ Partial Public Class AboutUs
                         Case "48x48"
                             strImage1 = String.Format("<img src=""{0}"" width=""48"" height=""48"" /> <br/>", DB.RSField(rs, "Icon"))
                     End Select
-                    strImage = strImage1.ToString()
+                    strImage = strImage1
                 End If
-                ltrDescription.Text = IIf(strImage.ToString() <> "", strImage & DB.RSField(rs, "Description").ToString(), DB.RSField(rs, "Description").ToString())
+                ltrDescription.Text = IIf(strImage <> "", strImage & DB.RSField(rs, "Description"), DB.RSField(rs, "Description"))
             End If
         Catch ex As Exception
         End Try

@@ -133,8 +133,8 @@ Partial Public Class Appointment
                 End If
 
                 'appdateTime
-                If (strAppDate.ToString() <> "") Or (strAppTime.ToString() <> "00:00") Then
-                    ltrAppDate.Text = Format(CDate(strAppDate.ToString()), MarketingLogic.GetMarketingDateFormat()) & " " & strAppTime.ToString()
+                If (strAppDate <> "") Or (strAppTime <> "00:00") Then
+                    ltrAppDate.Text = Format(CDate(strAppDate), MarketingLogic.GetMarketingDateFormat()) & " " & strAppTime
                 End If
 
                 'Operator
@@ -153,15 +153,15 @@ Partial Public Class Appointment
 
                 'status
                 Select Case strStatus
-                    Case CType(0, String)
+                    Case "0"
                         ltrStatus.Text = "Pending"
                         imgAccept.Visible = True
                         imgDecline.Visible = True
-                    Case CType(1, String)
+                    Case "1"
                         ltrStatus.Text = "Accept"
                         imgAccept.Visible = False
                         imgDecline.Visible = False
-                    Case CType(2, String)
+                    Case "2"
                         ltrStatus.Text = "Cancel"
                         imgAccept.Visible = False
                         imgDecline.Visible = False
@@ -225,7 +225,7 @@ Partial Public Class Appointment
     Protected Sub gMain_Sorting(ByVal sender As Object, ByVal e As GridViewSortEventArgs) Handles gMain.Sorting
         Try
             gMain.EditIndex = -1
-            ViewState("Sort") = e.SortExpression().ToString()
+            ViewState("Sort") = e.SortExpression
             If (ViewState("SortOrder").ToString() = "ASC") Then
                 ViewState("SortOrder") = "DESC"
             Else
@@ -258,7 +258,7 @@ Partial Public Class Appointment
             strsql = String.Format("UPDATE tblAppointment SET AppConform=2,ModifiedBy={0},ModifiedDt={1} WHERE LogID={2} AND ClientID={3} AND AppConform=0", CommonLogic.SQuote(UserID), CommonLogic.SQuote(DateTime.Now.ToString()), LogID, CustID)
             DB.ExecuteSQL(strsql)
 
-            strsql = " INSERT INTO tblAppointment(LogID,ClientID,Subject,Description,AppDate,AppTime,OperatorID,CreatedBy) VALUES ( " & LogID & "," & CustID & "," & CommonLogic.SQuote(txtSubject.Text) & "," & CommonLogic.SQuote(txtDescription.Value) & ", " & CommonLogic.SQuote(appDate.ToString()) & "," & CommonLogic.SQuote(ddlHour.SelectedValue & ":" & ddlMinute.SelectedValue) & ",  " & CommonLogic.SQuote(ddlOperator.SelectedValue) & "," & CommonLogic.SQuote(UserID) & " ) "
+            strsql = " INSERT INTO tblAppointment(LogID,ClientID,Subject,Description,AppDate,AppTime,OperatorID,CreatedBy) VALUES ( " & LogID & "," & CustID & "," & CommonLogic.SQuote(txtSubject.Text) & "," & CommonLogic.SQuote(txtDescription.Value) & ", " & CommonLogic.SQuote(appDate) & "," & CommonLogic.SQuote(ddlHour.SelectedValue & ":" & ddlMinute.SelectedValue) & ",  " & CommonLogic.SQuote(ddlOperator.SelectedValue) & "," & CommonLogic.SQuote(UserID) & " ) "
             DB.ExecuteSQL(strsql)
             doPaging()
             RefreshForm()

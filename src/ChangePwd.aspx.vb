@@ -41,7 +41,7 @@ Partial Public Class ChangePwd
             If Me.Page.IsValid Then
                 'Update Password
                 Dim myReader As IDataReader = AbsoluteCommon.DB.GetRS(String.Format("SELECT [Password] FROM tblUsers Where UserID={0}", UserID))
-                If myReader.Read = True And (String.Compare(AbsoluteCommon.DB.RSField(myReader, "Password").ToString(), txtOldPass.Text.ToString(), False) <> 0) Then
+                If myReader.Read = True And (String.Compare(AbsoluteCommon.DB.RSField(myReader, "Password"), txtOldPass.Text, False) <> 0) Then
                     aMsgBox(AbsoluteCommon.MarketingLogic.GetResourceItem("MisMatchPwdChange.msg"))
                     Exit Sub
                 End If

@@ -32,7 +32,7 @@ Partial Class Client
             If Not Page.IsPostBack Then
                 IntializeContent()
                 ViewState("LogID") = "0"
-                If CustID.ToString <> "" Then
+                If CustID <> "" Then
                     btnSubmit.Text = "Update"
                     getClientProfile()
                     getLogID()
@@ -244,7 +244,7 @@ Partial Class Client
     Protected Sub btnFollowUp_Click(sender As Object, e As EventArgs) Handles btnFollowUp.Click
         Try
             LogID = ViewState("LogID").ToString()
-            Response.Redirect(String.Format("FollowClient.aspx?lid={0}", LogID.ToString()))
+            Response.Redirect(String.Format("FollowClient.aspx?lid={0}", LogID))
         Catch ex As Exception
 
         End Try
@@ -254,7 +254,7 @@ Partial Class Client
     Protected Sub btnAppointment_Click(sender As Object, e As EventArgs) Handles btnAppointment.Click
         Try
             LogID = ViewState("LogID").ToString()
-            Response.Redirect(String.Format("Appointment.aspx?lid={0}", LogID.ToString()))
+            Response.Redirect(String.Format("Appointment.aspx?lid={0}", LogID))
         Catch ex As Exception
 
         End Try

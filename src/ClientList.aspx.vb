@@ -47,7 +47,7 @@ Partial Public Class ClientList
         If strReturnURL <> "" Then
             sbMsg.Append("window.location='" & strReturnURL & "';")
         End If
-        ScriptManager.RegisterStartupScript(CType(Me, Page), Me.GetType(), "show", sbMsg.ToString(), True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", sbMsg.ToString(), True)
     End Sub
 
     Protected Sub IntializeContent()
@@ -122,16 +122,16 @@ Partial Public Class ClientList
                 aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"), "")
                 Exit Sub
             End If
-            SQL.Append(String.Format("UPDATE tblClient SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ClientID = {0} ", iden.ToString(), CommonLogic.SQuote(UserID), CommonLogic.SQuote(DateTime.Now.ToString())))
+            SQL.Append(String.Format("UPDATE tblClient SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ClientID = {0} ", iden, CommonLogic.SQuote(UserID), CommonLogic.SQuote(DateTime.Now.ToString())))
             DB.ExecuteSQL(SQL.ToString())
 
-            sqlclient = String.Format("UPDATE tblClientListing SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ClientID = {0} ", iden.ToString(), CommonLogic.SQuote(UserID), CommonLogic.SQuote(DateTime.Now.ToString()))
+            sqlclient = String.Format("UPDATE tblClientListing SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ClientID = {0} ", iden, CommonLogic.SQuote(UserID), CommonLogic.SQuote(DateTime.Now.ToString()))
             DB.ExecuteSQL(sqlclient)
 
-            sqlclient = String.Format("UPDATE tblClientFollow SET DelFlg=True WHERE ClientID = {0} ", iden.ToString())
+            sqlclient = String.Format("UPDATE tblClientFollow SET DelFlg=True WHERE ClientID = {0} ", iden)
             DB.ExecuteSQL(sqlclient)
 
-            sqlclient = String.Format("UPDATE tblAppointment SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ClientID = {0} ", iden.ToString(), CommonLogic.SQuote(UserID), CommonLogic.SQuote(DateTime.Now.ToString()))
+            sqlclient = String.Format("UPDATE tblAppointment SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ClientID = {0} ", iden, CommonLogic.SQuote(UserID), CommonLogic.SQuote(DateTime.Now.ToString()))
             DB.ExecuteSQL(sqlclient)
 
             doPaging()
@@ -155,7 +155,7 @@ Partial Public Class ClientList
     Protected Sub gMain_Sorting(ByVal sender As Object, ByVal e As GridViewSortEventArgs) Handles gMain.Sorting
         Try
             gMain.EditIndex = -1
-            Me.ViewState("Sort") = e.SortExpression.ToString()
+            Me.ViewState("Sort") = e.SortExpression
             If Me.ViewState("SortOrder").ToString() = "ASC" Then
                 Me.ViewState("SortOrder") = "DESC"
             Else
@@ -183,7 +183,7 @@ Partial Public Class ClientList
             If Not strClientList = "" Then
                 strCallDate = CommonLogic.Form("ReminderDate")
 
-                If Not strCallDate.ToString() = "" Then
+                If Not strCallDate = "" Then
                     If Format(Convert.ToDateTime(strCallDate), MarketingLogic.GetMarketingDateFormat()) < Format(DateTime.Now(), MarketingLogic.GetMarketingDateFormat()) Then
                         aMsgBox("Please enter current date or future date.")
                         Exit Sub
@@ -207,25 +207,25 @@ Partial Public Class ClientList
                     End If
                     rsCount.Dispose()
                     rsCount.Close()
-                    SQL = "SELECT LogID FROM tblClientListing WHERE ClientID = " & strArr(intCount).ToString() & " AND DelFlg=False AND OverHanded=False"
+                    SQL = "SELECT LogID FROM tblClientListing WHERE ClientID = " & strArr(intCount) & " AND DelFlg=False AND OverHanded=False"
                     rsCount = DB.GetRS(SQL)
                     If rsCount.Read() Then
                         strLogID = rsCount("LogID").ToString()
-                        SQL = "UPDATE tblClientListing SET OverHanded=True,ModifiedBy=" & CommonLogic.SQuote(UserID) & ",ModifiedDt=" & CommonLogic.SQuote(DateTime.Now().ToString()) & " WHERE ClientID = " & strArr(intCount).ToString() & " AND DelFlg=False"
+                        SQL = "UPDATE tblClientListing SET OverHanded=True,ModifiedBy=" & CommonLogic.SQuote(UserID) & ",ModifiedDt=" & CommonLogic.SQuote(DateTime.Now().ToString()) & " WHERE ClientID = " & strArr(intCount) & " AND DelFlg=False"
                         DB.ExecuteSQL(SQL)
 
-                        If Not strCallDate.ToString() = "" Then
-                            SQL = "INSERT INTO tblClientListing(LogID,ClientID,CallOn,OperatorID,CreatedBy)VALUES(  " & CommonLogic.SQuote(strLogID) & ", " & strArr(intCount).ToString() & "," & CommonLogic.SQuote(strCallDate.ToString()) & "," & ddlOperator.SelectedValue & "," & CommonLogic.SQuote(UserID) & " )"
+                        If Not strCallDate = "" Then
+                            SQL = "INSERT INTO tblClientListing(LogID,ClientID,CallOn,OperatorID,CreatedBy)VALUES(  " & CommonLogic.SQuote(strLogID) & ", " & strArr(intCount) & "," & CommonLogic.SQuote(strCallDate) & "," & ddlOperator.SelectedValue & "," & CommonLogic.SQuote(UserID) & " )"
                         Else
-                            SQL = "INSERT INTO tblClientListing(LogID,ClientID,OperatorID,CreatedBy)VALUES(  " & CommonLogic.SQuote(strLogID) & ", " & strArr(intCount).ToString() & "," & ddlOperator.SelectedValue & "," & CommonLogic.SQuote(UserID) & " )"
+                            SQL = "INSERT INTO tblClientListing(LogID,ClientID,OperatorID,CreatedBy)VALUES(  " & CommonLogic.SQuote(strLogID) & ", " & strArr(intCount) & "," & ddlOperator.SelectedValue & "," & CommonLogic.SQuote(UserID) & " )"
                         End If
 
                         DB.ExecuteSQL(SQL)
                     Else
-                        If Not strCallDate.ToString() = "" AndAlso Not strLogID.ToString() = "" Then
-                            SQL = "INSERT INTO tblClientListing(LogID,ClientID,CallOn,OperatorID,CreatedBy)VALUES(  " & CommonLogic.SQuote(strLogID) & ", " & strArr(intCount).ToString() & "," & CommonLogic.SQuote(strCallDate.ToString()) & "," & ddlOperator.SelectedValue & "," & CommonLogic.SQuote(UserID) & " )"
-                        ElseIf Not strLogID.ToString() = "" Then
-                            SQL = "INSERT INTO tblClientListing(LogID,ClientID,OperatorID,CreatedBy)VALUES(  " & CommonLogic.SQuote(strLogID) & ", " & strArr(intCount).ToString() & "," & ddlOperator.SelectedValue & "," & CommonLogic.SQuote(UserID) & " )"
+                        If Not strCallDate = "" AndAlso Not strLogID = "" Then
+                            SQL = "INSERT INTO tblClientListing(LogID,ClientID,CallOn,OperatorID,CreatedBy)VALUES(  " & CommonLogic.SQuote(strLogID) & ", " & strArr(intCount) & "," & CommonLogic.SQuote(strCallDate) & "," & ddlOperator.SelectedValue & "," & CommonLogic.SQuote(UserID) & " )"
+                        ElseIf Not strLogID = "" Then
+                            SQL = "INSERT INTO tblClientListing(LogID,ClientID,OperatorID,CreatedBy)VALUES(  " & CommonLogic.SQuote(strLogID) & ", " & strArr(intCount) & "," & ddlOperator.SelectedValue & "," & CommonLogic.SQuote(UserID) & " )"
                         Else
                             aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"), "")
                             Exit Sub

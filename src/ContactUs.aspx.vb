@@ -45,9 +45,9 @@ Partial Public Class ContactUs
                         Case "48x48"
                             strIcon = String.Format("<img src=""{0}"" width=""48"" height=""48"" /> <br/>", DB.RSField(reader, "Icon"))
                     End Select
-                    strIconHTML = strIcon.ToString()
+                    strIconHTML = strIcon
                 End If
-                ltrDescription.Text = IIf(strIconHTML.ToString() <> "", strIconHTML & DB.RSField(reader, "Description").ToString(), DB.RSField(reader, "Description").ToString())
+                ltrDescription.Text = IIf(strIconHTML <> "", strIconHTML & DB.RSField(reader, "Description"), DB.RSField(reader, "Description"))
             End If
         Catch ex As Exception
 
@@ -90,7 +90,7 @@ Partial Public Class ContactUs
                 DB.ExecuteSQL(strSql)
                 strMail = String.Format(" Name : {0} <br/> Phone No : {1} <br/> E-Mail : {2} <br/> Subject : {3} <br/> Message : {4} <br/>", Server.HtmlEncode(txtName.Text), Server.HtmlEncode(txtPhoneNo.Text), Server.HtmlEncode(txtEmail.Text), Server.HtmlEncode(txtSubject.Text), Server.HtmlEncode(txtMsg.Value))
 
-                MarketingLogic.SendMail(txtEmail.Text, getMailFrom(), txtSubject.Text, strMail.ToString(), True, "", "")
+                MarketingLogic.SendMail(txtEmail.Text, getMailFrom(), txtSubject.Text, strMail, True, "", "")
                 RefreshForm()
                 aMsgBox(GetResourceItem("ContactUsSubmit.msg"), "")
             End If

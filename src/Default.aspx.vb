@@ -70,9 +70,9 @@ Partial Class _Default
                         Case "48x48"
                             str = String.Format("<img src=""{0}"" width=""48"" height=""48"" /> <br/>", DB.RSField(rsData, "Icon"))
                     End Select
-                    strIcon = str.ToString()
+                    strIcon = str
                 End If
-                ltrDescription.Text = IIf(Not strIcon.ToString() = "", strIcon + DB.RSField(rsData, "Description").ToString(), DB.RSField(rsData, "Description").ToString())
+                ltrDescription.Text = IIf(Not strIcon = "", strIcon + DB.RSField(rsData, "Description"), DB.RSField(rsData, "Description"))
             End If
         Catch ex As Exception
 

@@ -149,7 +149,7 @@ Partial Class EnquiryInfo
             If Not IsSortColumn(e.SortExpression) Then
                 Exit Sub
             End If
-            Me.ViewState("ContactSort") = e.SortExpression.ToString()
+            Me.ViewState("ContactSort") = e.SortExpression
             ' The direction flips on every accepted click, even when the column changes. Starting
             ' from the default DESC, the first click on any column sorts ASC.
             If Me.ViewState("ContactSortOrder").ToString() = "ASC" Then
@@ -226,7 +226,7 @@ Partial Class EnquiryInfo
             If Not IsSortColumn(e.SortExpression) Then
                 Exit Sub
             End If
-            Me.ViewState("EnquirySort") = e.SortExpression.ToString()
+            Me.ViewState("EnquirySort") = e.SortExpression
             If Me.ViewState("EnquirySortOrder").ToString() = "ASC" Then
                 Me.ViewState("EnquirySortOrder") = "DESC"
             Else
@@ -302,7 +302,7 @@ Partial Class EnquiryInfo
             If Not IsSortColumn(e.SortExpression) Then
                 Exit Sub
             End If
-            Me.ViewState("FeedSort") = e.SortExpression.ToString()
+            Me.ViewState("FeedSort") = e.SortExpression
             If Me.ViewState("FeedSortOrder").ToString() = "ASC" Then
                 Me.ViewState("FeedSortOrder") = "DESC"
             Else

@@ -39,12 +39,12 @@ Public Class FollowClient
 
             IntializeContent()
 
-            If String.IsNullOrEmpty(CustID.ToString()) Then
+            If String.IsNullOrEmpty(CustID) Then
                 IntalizeClient()
                 CustID = Convert.ToString(ViewState("CustID"))
             End If
 
-            If CustID.ToString() <> "" Then
+            If CustID <> "" Then
                 getClientProfile()
             End If
 
@@ -194,7 +194,7 @@ Public Class FollowClient
             DB.ExecuteSQL(SQL)
 
             strdate = CommonLogic.Form("ReminderDate")
-            If strdate.ToString() <> "" Then
+            If strdate <> "" Then
                 SQL = " INSERT INTO tblClientFollow(LogID,ClientID,OperatorID,ResponseType,Description,ReminderMe,ReminderTime,CreatedBy) VALUES ( " & _
                       CLng(LogID) & "," & CLng(CustID) & "," & UserID & ", " & _
                       CommonLogic.SQuote(ddlReference.SelectedValue) & "," & _
@@ -254,8 +254,8 @@ Public Class FollowClient
                 Dim ReminderMe As String = e.Row.DataItem("ReminderMe").ToString()
                 Dim ReminderTime As String = e.Row.DataItem("ReminderTime").ToString()
 
-                If (ReminderMe.ToString() <> "") Or (ReminderTime <> "00:00") Then
-                    ltrReminder.Text = If(ReminderMe.ToString() <> "", Format(CDate(ReminderMe.ToString()), MarketingLogic.GetMarketingDateFormat()) + " ", "") + ReminderTime.ToString()
+                If (ReminderMe <> "") Or (ReminderTime <> "00:00") Then
+                    ltrReminder.Text = If(ReminderMe <> "", Format(CDate(ReminderMe), MarketingLogic.GetMarketingDateFormat()) + " ", "") + ReminderTime
                 End If
 
                 SQL = "SELECT ResponseType FROM tbl_Master_ResponseType WHERE DelFlg=False AND ResponseID= " & CLng(ResponseType)
@@ -297,7 +297,7 @@ Public Class FollowClient
             If Not gMain.Columns.OfType(Of DataControlField)().Any(Function(c) Not String.IsNullOrEmpty(c.SortExpression) AndAlso c.SortExpression = e.SortExpression) Then
                 Exit Sub
             End If
-            ViewState("Sort") = e.SortExpression.ToString()
+            ViewState("Sort") = e.SortExpression
             If ViewState("SortOrder").ToString() = "ASC" Then
                 ViewState("SortOrder") = "DESC"
             Else

@@ -222,7 +222,7 @@ Public Class Holiday
                     Case "12"
                         str = "December"
                 End Select
-                ltrHoliday.Text = str.ToString() & ", " & Day.ToString()
+                ltrHoliday.Text = str & ", " & Day
             End If
         Catch ex As Exception
 
@@ -272,7 +272,7 @@ Public Class Holiday
     Protected Sub gMain_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles gMain.Sorting
         Try
             gMain.EditIndex = -1
-            ViewState("Sort") = e.SortExpression.ToString()
+            ViewState("Sort") = e.SortExpression
             ' The direction flips on every sort click, even when a different column is chosen. The
             ' new column inherits the flipped direction.
             If (ViewState("SortOrder").ToString() = "ASC") Then

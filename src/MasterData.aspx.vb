@@ -24,7 +24,7 @@ Partial Class MasterData
         Response.AddHeader("pragma", "no-cache")
 
         UserID = CommonLogic.Session("UserID")
-        If String.IsNullOrEmpty(UserID.ToString()) Then Response.Redirect("SignUp.aspx")
+        If String.IsNullOrEmpty(UserID) Then Response.Redirect("SignUp.aspx")
 
         If Not Me.Page.IsPostBack Then
             getViewState()
@@ -186,7 +186,7 @@ Partial Class MasterData
                 Try
                     strID = CLng(e.CommandArgument).ToString()
 
-                    sbSQL.Append(String.Format("UPDATE tbl_Master_BoundType SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE BoundID = {0} ", strID.ToString(), SQuote(UserID), SQuote(DateTime.Now.ToString())))
+                    sbSQL.Append(String.Format("UPDATE tbl_Master_BoundType SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE BoundID = {0} ", strID, SQuote(UserID), SQuote(DateTime.Now.ToString())))
 
                     DB.ExecuteSQL(sbSQL.ToString())
 
@@ -222,7 +222,7 @@ Partial Class MasterData
     Protected Sub grdBound_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles grdBound.Sorting
         Try
             grdBound.EditIndex = -1
-            ViewState("BoundSort") = e.SortExpression.ToString()
+            ViewState("BoundSort") = e.SortExpression
             If ViewState("BoundSortOrder").ToString() = "ASC" Then
                 ViewState("BoundSortOrder") = "DESC"
             Else
@@ -251,7 +251,7 @@ Partial Class MasterData
         Dim strSQL As String = String.Empty
         Try
             If Me.Page.IsValid Then
-                Dim txtEditBound As TextBox = CType(grdBound.Rows(Convert.ToInt32(e.RowIndex)).FindControl("txtEditBoundType"), TextBox)
+                Dim txtEditBound As TextBox = CType(grdBound.Rows(e.RowIndex).FindControl("txtEditBoundType"), TextBox)
                 strSQL = " UPDATE tbl_Master_BoundType SET BoundType = " & SQuote(txtEditBound.Text) & _
                                              ",  ModifiedBy= " & SQuote(UserID) & _
                                              ",  ModifiedDt= " & SQuote(DateTime.Now.ToString()) & _
@@ -345,7 +345,7 @@ Partial Class MasterData
 
             ElseIf CompanyLogo.PostedFile.ContentLength > 0 AndAlso _
                    (InStr(CompanyLogo.PostedFile.ContentType.ToLower, "image") = 0 OrElse Not IsImageFileName(CompanyLogo.FileName)) Then
-                aMsgBox("Not a Image File \n Your File type is : " + CompanyLogo.PostedFile.ContentType.ToString)
+                aMsgBox("Not a Image File \n Your File type is : " + CompanyLogo.PostedFile.ContentType)
                 Exit Sub
 
             ElseIf CompanyLogo.PostedFile.ContentLength > 512000 Then
@@ -393,7 +393,7 @@ Partial Class MasterData
                          SQuote(txtLastName.Text) & "," & _
                          SQuote(txtCompanyName.Text) & ",  " & _
                          SQuote(txtEmail.Text) & "," & _
-                         SQuote(PhotoURL.ToString()) & ",  " & _
+                         SQuote(PhotoURL) & ",  " & _
                          SQuote(txtLogoAltText.Text) & "," & _
                          SQuote(txtPhoneNo.Text) & ",  " & _
                          SQuote(txtMobileNo.Text) & "," & _
@@ -519,7 +519,7 @@ Partial Class MasterData
                 Try
                     strID = CLng(e.CommandArgument).ToString()
 
-                    sbSQL.Append(String.Format("UPDATE tbl_Master_Country SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE CountryID = {0} ", strID.ToString(), SQuote(UserID), SQuote(DateTime.Now.ToString())))
+                    sbSQL.Append(String.Format("UPDATE tbl_Master_Country SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE CountryID = {0} ", strID, SQuote(UserID), SQuote(DateTime.Now.ToString())))
 
                     DB.ExecuteSQL(sbSQL.ToString())
 
@@ -554,7 +554,7 @@ Partial Class MasterData
     Protected Sub grdCountry_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles grdCountry.Sorting
         Try
             grdCountry.EditIndex = -1
-            ViewState("CountrySort") = e.SortExpression.ToString()
+            ViewState("CountrySort") = e.SortExpression
             If ViewState("CountrySortOrder").ToString() = "ASC" Then
                 ViewState("CountrySortOrder") = "DESC"
             Else
@@ -582,7 +582,7 @@ Partial Class MasterData
     Protected Sub grdCountry_RowUpdating(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewUpdateEventArgs) Handles grdCountry.RowUpdating
         Dim strSQL As String = String.Empty
         Try
-            Dim txtEditCountry As TextBox = CType(grdCountry.Rows(Convert.ToInt32(e.RowIndex)).FindControl("txtEditCountry"), TextBox)
+            Dim txtEditCountry As TextBox = CType(grdCountry.Rows(e.RowIndex).FindControl("txtEditCountry"), TextBox)
             strSQL = " UPDATE tbl_Master_Country SET CountryName = " & SQuote(txtEditCountry.Text) & _
                                          ",  ModifiedBy= " & SQuote(UserID) & _
                                          ",  ModifiedDt= " & SQuote(DateTime.Now.ToString()) & _
@@ -669,7 +669,7 @@ Partial Class MasterData
                 Try
                     strID = CLng(e.CommandArgument).ToString()
 
-                    sbSQL.Append(String.Format("UPDATE tbl_Master_IndusType SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE IndusID = {0} ", strID.ToString(), SQuote(UserID), SQuote(DateTime.Now.ToString())))
+                    sbSQL.Append(String.Format("UPDATE tbl_Master_IndusType SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE IndusID = {0} ", strID, SQuote(UserID), SQuote(DateTime.Now.ToString())))
 
                     DB.ExecuteSQL(sbSQL.ToString())
 
@@ -704,7 +704,7 @@ Partial Class MasterData
     Protected Sub grdIndus_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles grdIndus.Sorting
         Try
             grdIndus.EditIndex = -1
-            ViewState("IndusSort") = e.SortExpression.ToString()
+            ViewState("IndusSort") = e.SortExpression
             If ViewState("IndusSortOrder").ToString() = "ASC" Then
                 ViewState("IndusSortOrder") = "DESC"
             Else
@@ -733,8 +733,8 @@ Partial Class MasterData
         Dim strSQL As String = String.Empty
         Try
             If Me.Page.IsValid Then
-                Dim txtEditIndus As TextBox = CType(grdIndus.Rows(Convert.ToInt32(e.RowIndex)).FindControl("txtEditIndus"), TextBox)
-                Dim txtEditIndusDesc As HtmlControls.HtmlTextArea = CType(grdIndus.Rows(Convert.ToInt32(e.RowIndex)).FindControl("txtEditIndusDesc"), HtmlControls.HtmlTextArea)
+                Dim txtEditIndus As TextBox = CType(grdIndus.Rows(e.RowIndex).FindControl("txtEditIndus"), TextBox)
+                Dim txtEditIndusDesc As HtmlControls.HtmlTextArea = CType(grdIndus.Rows(e.RowIndex).FindControl("txtEditIndusDesc"), HtmlControls.HtmlTextArea)
 
                 strSQL = " UPDATE tbl_Master_IndusType SET IndustryType = " & SQuote(txtEditIndus.Text) & _
                                              ",  Description = " & SQuote(txtEditIndusDesc.Value) & _
@@ -821,7 +821,7 @@ Partial Class MasterData
                 Try
                     strID = CLng(e.CommandArgument).ToString()
 
-                    sbSQL.Append(String.Format("UPDATE tbl_Master_Preference SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE PreferID = {0} ", strID.ToString(), SQuote(UserID), SQuote(DateTime.Now.ToString())))
+                    sbSQL.Append(String.Format("UPDATE tbl_Master_Preference SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE PreferID = {0} ", strID, SQuote(UserID), SQuote(DateTime.Now.ToString())))
 
                     DB.ExecuteSQL(sbSQL.ToString())
 
@@ -856,7 +856,7 @@ Partial Class MasterData
     Protected Sub grdPreference_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles grdPreference.Sorting
         Try
             grdPreference.EditIndex = -1
-            ViewState("PreferSort") = e.SortExpression.ToString()
+            ViewState("PreferSort") = e.SortExpression
             If ViewState("PreferSortOrder").ToString() = "ASC" Then
                 ViewState("PreferSortOrder") = "DESC"
             Else
@@ -885,7 +885,7 @@ Partial Class MasterData
         Dim strSQL As String = String.Empty
         Try
             If Me.Page.IsValid Then
-                Dim txtEditPreference As TextBox = CType(grdPreference.Rows(Convert.ToInt32(e.RowIndex)).FindControl("txtEditPreference"), TextBox)
+                Dim txtEditPreference As TextBox = CType(grdPreference.Rows(e.RowIndex).FindControl("txtEditPreference"), TextBox)
                 strSQL = " UPDATE tbl_Master_Preference SET [Name] = " & SQuote(txtEditPreference.Text) & _
                                              ",  ModifiedBy= " & SQuote(UserID) & _
                                              ",  ModifiedDt= " & SQuote(DateTime.Now.ToString()) & _
@@ -989,7 +989,7 @@ Partial Class MasterData
 
             ElseIf fileProductImage.PostedFile.ContentLength > 0 AndAlso _
                    (InStr(fileProductImage.PostedFile.ContentType.ToLower, "image") = 0 OrElse Not IsImageFileName(fileProductImage.FileName)) Then
-                aMsgBox("Not a Image File \n Your File type is : " + fileProductImage.PostedFile.ContentType.ToString)
+                aMsgBox("Not a Image File \n Your File type is : " + fileProductImage.PostedFile.ContentType)
                 Exit Sub
 
             ElseIf fileProductImage.PostedFile.ContentLength > 512000 Then
@@ -1001,12 +1001,12 @@ Partial Class MasterData
 
             If ViewState("ProductIndex").ToString() = "0" Then
 
-                If PhotoURL.ToString() <> "" Then
+                If PhotoURL <> "" Then
                     strSQL = " INSERT INTO tbl_Master_Product([Name],[Title],[Description],[ImageURL],[CreatedBy])  VALUES (" & _
                                  SQuote(txtProductName.Text) & "," & _
                                  SQuote(txtProductTitle.Text) & ",  " & _
                                  SQuote(txtProdDesc.Value) & ", " & _
-                                 SQuote(PhotoURL.ToString()) & ", " & _
+                                 SQuote(PhotoURL) & ", " & _
                                  SQuote(UserID) & ")"
                 Else
                     strSQL = " INSERT INTO tbl_Master_Product([Name],[Title],[Description],[CreatedBy])  VALUES (" & _
@@ -1081,7 +1081,7 @@ Partial Class MasterData
                 Try
                     strID = CLng(e.CommandArgument).ToString()
 
-                    sbSQL.Append(String.Format("UPDATE tbl_Master_Product SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ProductID = {0} ", strID.ToString(), SQuote(UserID), SQuote(DateTime.Now.ToString())))
+                    sbSQL.Append(String.Format("UPDATE tbl_Master_Product SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ProductID = {0} ", strID, SQuote(UserID), SQuote(DateTime.Now.ToString())))
 
                     DB.ExecuteSQL(sbSQL.ToString())
 
@@ -1119,7 +1119,7 @@ Partial Class MasterData
     Protected Sub grdProduct_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles grdProduct.Sorting
         Try
             grdProduct.EditIndex = -1
-            ViewState("ProductSort") = e.SortExpression.ToString()
+            ViewState("ProductSort") = e.SortExpression
             If ViewState("ProductSortOrder").ToString() = "ASC" Then
                 ViewState("ProductSortOrder") = "DESC"
             Else
@@ -1190,7 +1190,7 @@ Partial Class MasterData
                 Try
                     strID = CLng(e.CommandArgument).ToString()
 
-                    sbSQL.Append(String.Format("UPDATE tbl_Master_Reference SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ReferenceID = {0} ", strID.ToString(), SQuote(UserID), SQuote(DateTime.Now.ToString())))
+                    sbSQL.Append(String.Format("UPDATE tbl_Master_Reference SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ReferenceID = {0} ", strID, SQuote(UserID), SQuote(DateTime.Now.ToString())))
 
                     DB.ExecuteSQL(sbSQL.ToString())
 
@@ -1225,7 +1225,7 @@ Partial Class MasterData
     Protected Sub grdReference_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles grdReference.Sorting
         Try
             grdReference.EditIndex = -1
-            ViewState("RefSort") = e.SortExpression.ToString()
+            ViewState("RefSort") = e.SortExpression
             If ViewState("RefSortOrder").ToString() = "ASC" Then
                 ViewState("RefSortOrder") = "DESC"
             Else
@@ -1254,7 +1254,7 @@ Partial Class MasterData
         Dim strSQL As String = String.Empty
         Try
             If Me.Page.IsValid Then
-                Dim txtEditReference As TextBox = CType(grdReference.Rows(Convert.ToInt32(e.RowIndex)).FindControl("txtEditReference"), TextBox)
+                Dim txtEditReference As TextBox = CType(grdReference.Rows(e.RowIndex).FindControl("txtEditReference"), TextBox)
                 strSQL = " UPDATE tbl_Master_Reference SET [Name] = " & SQuote(txtEditReference.Text) & _
                                              ",  ModifiedBy= " & SQuote(UserID) & _
                                              ",  ModifiedDt= " & SQuote(DateTime.Now.ToString()) & _
@@ -1339,7 +1339,7 @@ Partial Class MasterData
                 Try
                     strID = CLng(e.CommandArgument).ToString()
 
-                    sbSQL.Append(String.Format("UPDATE tbl_Master_ResponseType SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ResponseID = {0} ", strID.ToString(), SQuote(UserID), SQuote(DateTime.Now.ToString())))
+                    sbSQL.Append(String.Format("UPDATE tbl_Master_ResponseType SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ResponseID = {0} ", strID, SQuote(UserID), SQuote(DateTime.Now.ToString())))
 
                     DB.ExecuteSQL(sbSQL.ToString())
 
@@ -1374,7 +1374,7 @@ Partial Class MasterData
     Protected Sub grdResponse_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles grdResponse.Sorting
         Try
             grdResponse.EditIndex = -1
-            ViewState("ResponseSort") = e.SortExpression.ToString()
+            ViewState("ResponseSort") = e.SortExpression
             If ViewState("ResponseSortOrder").ToString() = "ASC" Then
                 ViewState("ResponseSortOrder") = "DESC"
             Else
@@ -1403,7 +1403,7 @@ Partial Class MasterData
         Dim strSQL As String = String.Empty
         Try
             If Me.Page.IsValid Then
-                Dim txtEditResponse As TextBox = CType(grdResponse.Rows(Convert.ToInt32(e.RowIndex)).FindControl("txtEditResponseType"), TextBox)
+                Dim txtEditResponse As TextBox = CType(grdResponse.Rows(e.RowIndex).FindControl("txtEditResponseType"), TextBox)
                 strSQL = " UPDATE tbl_Master_ResponseType SET [ResponseType] = " & SQuote(txtEditResponse.Text) & _
                                              ",  ModifiedBy= " & SQuote(UserID) & _
                                              ",  ModifiedDt= " & SQuote(DateTime.Now.ToString()) & _
@@ -1459,7 +1459,7 @@ Partial Class MasterData
                 Try
                     strID = CLng(e.CommandArgument).ToString()
 
-                    sbSQL.Append(String.Format("UPDATE tbl_Newsletter_Subscriber SET DelFlg=True,ModifiedDt={1} WHERE SubscriberID = {0} ", strID.ToString(), SQuote(DateTime.Now.ToString())))
+                    sbSQL.Append(String.Format("UPDATE tbl_Newsletter_Subscriber SET DelFlg=True,ModifiedDt={1} WHERE SubscriberID = {0} ", strID, SQuote(DateTime.Now.ToString())))
 
                     DB.ExecuteSQL(sbSQL.ToString())
 
@@ -1494,7 +1494,7 @@ Partial Class MasterData
     Protected Sub grdSubscriber_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles grdSubscriber.Sorting
         Try
             grdSubscriber.EditIndex = -1
-            ViewState("SubsciberSort") = e.SortExpression.ToString()
+            ViewState("SubsciberSort") = e.SortExpression
             If ViewState("SubsciberSortOrder").ToString() = "ASC" Then
                 ViewState("SubsciberSortOrder") = "DESC"
             Else
@@ -1581,7 +1581,7 @@ Partial Class MasterData
 
             ElseIf OurClientLogo.PostedFile.ContentLength > 0 AndAlso _
                    (InStr(OurClientLogo.PostedFile.ContentType.ToLower, "image") = 0 OrElse Not IsImageFileName(OurClientLogo.FileName)) Then
-                aMsgBox("Not a Image File \n Your File type is : " + OurClientLogo.PostedFile.ContentType.ToString)
+                aMsgBox("Not a Image File \n Your File type is : " + OurClientLogo.PostedFile.ContentType)
                 Exit Sub
 
             ElseIf OurClientLogo.PostedFile.ContentLength > 512000 Then
@@ -1593,10 +1593,10 @@ Partial Class MasterData
 
             If ViewState("ClientIndex").ToString() = "0" Then
 
-                If PhotoURL.ToString() <> "" Then
+                If PhotoURL <> "" Then
                     strSQL = " INSERT INTO tblOurClient([Name],[LogoURL],[Description],[CreatedBy])  VALUES (" & _
                                  SQuote(txtOurClientName.Text) & "," & _
-                                 SQuote(PhotoURL.ToString()) & ",  " & _
+                                 SQuote(PhotoURL) & ",  " & _
                                  SQuote(txtOurClientDesc.Value) & ", " & _
                                  SQuote(UserID) & ")"
                 Else
@@ -1670,7 +1670,7 @@ Partial Class MasterData
                 Try
                     strID = CLng(e.CommandArgument).ToString()
 
-                    sbSQL.Append(String.Format("UPDATE tblOurClient SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ClientID = {0} ", strID.ToString(), SQuote(UserID), SQuote(DateTime.Now.ToString())))
+                    sbSQL.Append(String.Format("UPDATE tblOurClient SET DelFlg=True,ModifiedBy={1},ModifiedDt={2} WHERE ClientID = {0} ", strID, SQuote(UserID), SQuote(DateTime.Now.ToString())))
 
                     DB.ExecuteSQL(sbSQL.ToString())
 
@@ -1708,7 +1708,7 @@ Partial Class MasterData
     Protected Sub grdOurClient_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles grdOurClient.Sorting
         Try
             grdOurClient.EditIndex = -1
-            ViewState("ClientSort") = e.SortExpression.ToString()
+            ViewState("ClientSort") = e.SortExpression
             If ViewState("ClientSortOrder").ToString() = "ASC" Then
                 ViewState("ClientSortOrder") = "DESC"
             Else

@@ -89,7 +89,7 @@ Partial Public Class Newsletter
             file_Renamed = attachFile1.FileName.Split("\")(attachFile1.FileName.Split("\").Length - 1)
             filepath = SaveAttachment(attachFile1, file_Renamed)
 
-            If path.ToString <> "" Then
+            If path <> "" Then
                 path = path & "," & filepath
             Else
                 path = filepath
@@ -99,7 +99,7 @@ Partial Public Class Newsletter
         If (attachFile2.FileName.Length > 0 AndAlso attachFile2.PostedFile.ContentLength < 512000) Then
             file_Renamed = attachFile2.FileName.Split("\")(attachFile2.FileName.Split("\").Length - 1)
             filepath = SaveAttachment(attachFile2, file_Renamed)
-            If path.ToString <> "" Then
+            If path <> "" Then
                 path = path & "," & filepath
             Else
                 path = filepath
@@ -108,7 +108,7 @@ Partial Public Class Newsletter
         If (attachFile3.FileName.Length > 0 AndAlso attachFile3.PostedFile.ContentLength < 512000) Then
             file_Renamed = attachFile3.FileName.Split("\")(attachFile3.FileName.Split("\").Length - 1)
             filepath = SaveAttachment(attachFile3, file_Renamed)
-            If path.ToString <> "" Then
+            If path <> "" Then
                 path = path & "," & filepath
             Else
                 path = filepath
@@ -117,7 +117,7 @@ Partial Public Class Newsletter
         If (attachFile4.FileName.Length > 0 AndAlso attachFile4.PostedFile.ContentLength < 512000) Then
             file_Renamed = attachFile4.FileName.Split("\")(attachFile4.FileName.Split("\").Length - 1)
             filepath = SaveAttachment(attachFile4, file_Renamed)
-            If path.ToString <> "" Then
+            If path <> "" Then
                 path = path & "," & filepath
             Else
                 path = filepath
@@ -162,7 +162,7 @@ Partial Public Class Newsletter
                     End Try
 
 
-                    objMail.IsBodyHtml = rbHTML.SelectedValue.ToString()
+                    objMail.IsBodyHtml = rbHTML.SelectedValue
                     objMail.Subject = txtSubject.Text
                     objMail.Body = Editor.Text
 
@@ -181,7 +181,7 @@ Partial Public Class Newsletter
 
 
                     For Each strAttchmnt As String In attachments
-                        If strAttchmnt.ToString() <> "" Then
+                        If strAttchmnt <> "" Then
                             Dim attachment As System.Net.Mail.Attachment
                             attachment = New System.Net.Mail.Attachment(strAttchmnt)
                             objMail.Attachments.Add(attachment)
@@ -216,7 +216,7 @@ Partial Public Class Newsletter
                 End While
 
                 For Each strAttchmnt As String In attachments
-                    If strAttchmnt.ToString() <> "" Then
+                    If strAttchmnt <> "" Then
                         File.Delete(strAttchmnt)
                         Directory.Delete(System.IO.Path.GetDirectoryName(strAttchmnt))
                     End If
@@ -226,7 +226,7 @@ Partial Public Class Newsletter
         Catch ex As Exception
             aMsgBox(MarketingLogic.GetResourceItem("CommonError.msg"))
             For Each strAttchmnt As String In attachments
-                If strAttchmnt.ToString() <> "" AndAlso File.Exists(strAttchmnt) Then
+                If strAttchmnt <> "" AndAlso File.Exists(strAttchmnt) Then
                     File.Delete(strAttchmnt)
                     Directory.Delete(System.IO.Path.GetDirectoryName(strAttchmnt))
                 End If

@@ -128,7 +128,7 @@ Partial Public Class Quotation
                 path = SaveAttachment(attachFile1)
                 ' attString is a comma-separated list of stored paths in slot order. GUID names
                 ' contain no comma or semicolon, so the split in SendQuotation recovers each path.
-                If attString.ToString <> "" Then
+                If attString <> "" Then
                     attString = attString + "," + path
                 Else
                     attString = path
@@ -136,7 +136,7 @@ Partial Public Class Quotation
             End If
             If attachFile2.FileName.Length > 0 AndAlso attachFile2.PostedFile.ContentLength < 512000 Then
                 path = SaveAttachment(attachFile2)
-                If attString.ToString <> "" Then
+                If attString <> "" Then
                     attString = attString + "," + path
                 Else
                     attString = path
@@ -144,7 +144,7 @@ Partial Public Class Quotation
             End If
             If attachFile3.FileName.Length > 0 AndAlso attachFile3.PostedFile.ContentLength < 512000 Then
                 path = SaveAttachment(attachFile3)
-                If attString.ToString <> "" Then
+                If attString <> "" Then
                     attString = attString + "," + path
                 Else
                     attString = path
@@ -152,7 +152,7 @@ Partial Public Class Quotation
             End If
             If attachFile4.FileName.Length > 0 AndAlso attachFile4.PostedFile.ContentLength < 512000 Then
                 path = SaveAttachment(attachFile4)
-                If attString.ToString <> "" Then
+                If attString <> "" Then
                     attString = attString + "," + path
                 Else
                     attString = path
@@ -184,7 +184,7 @@ Partial Public Class Quotation
             End Try
             ' CBool accepts "0" or "1" here, and the same value is written unquoted into the SQL,
             ' so rbHTML values must stay numeric.
-            msg.IsBodyHtml = CBool(rbHTML.SelectedValue.ToString)
+            msg.IsBodyHtml = CBool(rbHTML.SelectedValue)
             msg.Subject = txtSubject.Text
             msg.Body = Editor.Text
             ' ccStr holds the BCC box and feeds msg.Bcc; bccStr below holds the CC box and feeds
@@ -212,7 +212,7 @@ Partial Public Class Quotation
 
             ' An empty attString splits into one empty entry, which the check below skips.
             For Each filePath As String In attchmentPath.Split(","c, ";"c)
-                If filePath.ToString <> "" Then
+                If filePath <> "" Then
 
                     Dim attachment As System.Net.Mail.Attachment = New System.Net.Mail.Attachment(Server.MapPath(filePath))
                     Dim attachmentName As String = Nothing
@@ -234,7 +234,7 @@ Partial Public Class Quotation
             ' File.Delete loop below, or the deletes fail.
             msg.Dispose()
             For Each filePath As String In attchmentPath.Split(","c, ";"c)
-                If filePath.ToString <> "" Then
+                If filePath <> "" Then
                     File.Delete(Server.MapPath(filePath))
                 End If
             Next

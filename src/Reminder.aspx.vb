@@ -53,7 +53,7 @@ Public Class Reminder
                 txtName.Text = AbsoluteCommon.DB.RSField(rs, "Name")
                 txtDescription.Value = AbsoluteCommon.DB.RSField(rs, "Description")
                 dt = AbsoluteCommon.DB.RSFieldDateTime(rs, "ReminderDate")
-                System.Web.UI.ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", "document.getElementById('ReminderDate').value='" + dt.ToString() + "';", True)
+                System.Web.UI.ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", "document.getElementById('ReminderDate').value='" + dt + "';", True)
             End If
         Catch ex As Exception
 
@@ -96,7 +96,7 @@ Public Class Reminder
     Protected Sub deleteRow(ByVal iden As String)
         Dim sb As New StringBuilder(2500)
         Try
-            sb.Append(String.Format("UPDATE tblReminder SET DelFlg=True WHERE ReminderID = {0} ", CLng(iden.ToString())))
+            sb.Append(String.Format("UPDATE tblReminder SET DelFlg=True WHERE ReminderID = {0} ", CLng(iden)))
             AbsoluteCommon.DB.ExecuteSQL(sb.ToString())
             doPaging()
             aMsgBox(AbsoluteCommon.MarketingLogic.GetResourceItem("DeleteReminder.msg"), "")
@@ -146,12 +146,12 @@ Public Class Reminder
         Dim rDate As String = String.Empty
         Try
             rDate = AbsoluteCommon.CommonLogic.Form("ReminderDate")
-            If (String.IsNullOrEmpty(rDate.ToString())) Then
+            If (String.IsNullOrEmpty(rDate)) Then
                 aMsgBox("please enter reminder date.")
                 Exit Sub
             End If
             Dim reminderDt As DateTime
-            If (Not DateTime.TryParse(rDate.ToString(), reminderDt) OrElse reminderDt.Date < System.DateTime.Today) Then
+            If (Not DateTime.TryParse(rDate, reminderDt) OrElse reminderDt.Date < System.DateTime.Today) Then
                 aMsgBox("Please check your reminder date, It should be current date or future date.")
                 Exit Sub
             End If

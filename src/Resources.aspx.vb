@@ -115,7 +115,7 @@ Partial Class Resources
             End If
 
             If whereClause.Length <> 0 Then selectSQL += " WHERE " + whereClause
-            ViewState("SQLString") = selectSQL.ToString()
+            ViewState("SQLString") = selectSQL
             selectSQL += " ORDER BY " + ViewState("Sort").ToString + " " + ViewState("SortOrder").ToString
             buildGridData(DB.GetDS(selectSQL, False))
 
@@ -161,7 +161,7 @@ Partial Class Resources
     Protected Sub gMain_RowUpdating(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewUpdateEventArgs) Handles gMain.RowUpdating
         Dim sql As String = String.Empty
         Try
-            Dim ResourceValue As TextBox = CType(gMain.Rows(Convert.ToInt32(e.RowIndex)).FindControl("txtResourceValue"), TextBox)
+            Dim ResourceValue As TextBox = CType(gMain.Rows(e.RowIndex).FindControl("txtResourceValue"), TextBox)
             sql = "UPDATE tbl_Master_Resources SET [ResourceValue] =" + CommonLogic.SQuote(ResourceValue.Text) + " WHERE [ResourceID]= " + gMain.DataKeys(e.RowIndex).Value.ToString()
             DB.ExecuteSQL(sql)
             gMain.EditIndex = -1
@@ -192,7 +192,7 @@ Partial Class Resources
     Protected Sub gMain_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles gMain.Sorting
         Try
             gMain.EditIndex = -1
-            ViewState("Sort") = e.SortExpression.ToString
+            ViewState("Sort") = e.SortExpression
             If ViewState("SortOrder").ToString = "ASC" Then
                 ViewState("SortOrder") = "DESC"
             Else

@@ -115,7 +115,7 @@ Partial Public Class SendMail
                         filename = "images/upload/" & shortFileName
                     End While
                     attachFile1.SaveAs(Server.MapPath(filename))
-                    If (attchmentPath.ToString <> "") Then
+                    If (attchmentPath <> "") Then
                         attchmentPath = attchmentPath & "," & filename
                     Else
                         attchmentPath = filename
@@ -132,7 +132,7 @@ Partial Public Class SendMail
                         filename = "images/upload/" & shortFileName
                     End While
                     attachFile2.SaveAs(Server.MapPath(filename))
-                    If (attchmentPath.ToString <> "") Then
+                    If (attchmentPath <> "") Then
                         attchmentPath = attchmentPath & "," & filename
                     Else
                         attchmentPath = filename
@@ -149,7 +149,7 @@ Partial Public Class SendMail
                         filename = "images/upload/" & shortFileName
                     End While
                     attachFile3.SaveAs(Server.MapPath(filename))
-                    If (attchmentPath.ToString <> "") Then
+                    If (attchmentPath <> "") Then
                         attchmentPath = attchmentPath & "," & filename
                     Else
                         attchmentPath = filename
@@ -166,7 +166,7 @@ Partial Public Class SendMail
                         filename = "images/upload/" & shortFileName
                     End While
                     attachFile4.SaveAs(Server.MapPath(filename))
-                    If (attchmentPath.ToString <> "") Then
+                    If (attchmentPath <> "") Then
                         attchmentPath = attchmentPath & "," & filename
                     Else
                         attchmentPath = filename
@@ -207,7 +207,7 @@ Partial Public Class SendMail
                 sendError = ex
             End Try
 
-            objMail.IsBodyHtml = CBool(rbHTML.SelectedValue.ToString)
+            objMail.IsBodyHtml = CBool(rbHTML.SelectedValue)
             objMail.Subject = txtSubject.Text
             objMail.Body = Editor.Text
 
@@ -235,7 +235,7 @@ Partial Public Class SendMail
             End If
 
             For Each attach As String In attachments
-                If (attach.ToString <> "") Then
+                If (attach <> "") Then
                     Dim attachment As Attachment = New Attachment(Server.MapPath(attach))
                     objMail.Attachments.Add(attachment)
                 End If
@@ -252,7 +252,7 @@ Partial Public Class SendMail
             objMail.Dispose()
 
             For Each attach As String In attachments
-                If (attach.ToString <> "") Then
+                If (attach <> "") Then
                     File.Delete(Server.MapPath(attach))
                 End If
             Next
@@ -264,7 +264,7 @@ Partial Public Class SendMail
 
             If (invalidEmail.ToString <> "") Then
                 strInvalid = Left(invalidEmail.ToString, invalidEmail.Length - 2)
-                aMsgBox(GetResourceItem("SendMail.msg") & "<br/> These are the invalid email " & strInvalid.ToString)
+                aMsgBox(GetResourceItem("SendMail.msg") & "<br/> These are the invalid email " & strInvalid)
             Else
                 aMsgBox(GetResourceItem("SendMail.msg"))
             End If

@@ -75,7 +75,7 @@ Partial Public Class ServiceList
                 ServicePhoto.SaveAs(Server.MapPath(imageSavePath))
             Else
                 If (ServicePhoto.PostedFile.ContentLength > 0) AndAlso ((InStr(ServicePhoto.PostedFile.ContentType.ToLower, "image") = 0) OrElse Not isImageName) Then
-                    aMsgBox("Not a Image File \n Your File type is : " & ServicePhoto.PostedFile.ContentType.ToString())
+                    aMsgBox("Not a Image File \n Your File type is : " & ServicePhoto.PostedFile.ContentType)
                     Exit Sub
                 End If
 
@@ -212,7 +212,7 @@ Partial Public Class ServiceList
     Protected Sub gMain_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles gMain.Sorting
         Try
             gMain.EditIndex = -1
-            ViewState("Sort") = e.SortExpression.ToString()
+            ViewState("Sort") = e.SortExpression
             If ViewState("SortOrder").ToString() = "ASC" Then
                 ViewState("SortOrder") = "DESC"
             Else

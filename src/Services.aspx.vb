@@ -38,23 +38,23 @@ Partial Public Class Services
             Dim oReader As IDataReader = AbsoluteCommon.DB.GetRS(SQLStatement)
             ltrService.Text = "<table cellpadding=""0"" cellspacing=""0"" width=""100%"">"
             While oReader.Read()
-                ltrService.Text &= String.Format("<tr><td align=""left"" valign=""top""><a name=""{0}"" id=""{0}""></a></td></tr>", AbsoluteCommon.DB.RSField(oReader, "ServiceID").ToString())
+                ltrService.Text &= String.Format("<tr><td align=""left"" valign=""top""><a name=""{0}"" id=""{0}""></a></td></tr>", AbsoluteCommon.DB.RSField(oReader, "ServiceID"))
                 If oReader("ImageURL").ToString() <> "" AndAlso oReader("Description").ToString() = "" Then
                     strImageUrl = String.Format("<img src=""{0}"" alt="""" />", oReader("ImageURL").ToString())
-                    ltrService.Text &= String.Format("<tr><td align=""left"" valign=""top"">{0}</td></tr>", strImageUrl.ToString())
+                    ltrService.Text &= String.Format("<tr><td align=""left"" valign=""top"">{0}</td></tr>", strImageUrl)
                 End If
-                ltrService.Text = ltrService.Text & String.Format("<tr><td align=""left"" valign=""top""><h3>{0}</h3></td></tr>", AbsoluteCommon.DB.RSField(oReader, "Name").ToString())
+                ltrService.Text = ltrService.Text & String.Format("<tr><td align=""left"" valign=""top""><h3>{0}</h3></td></tr>", AbsoluteCommon.DB.RSField(oReader, "Name"))
                 If oReader("Title").ToString() <> "" Then
-                    ltrService.Text = ltrService.Text & String.Format("<tr><td align=""left"" valign=""top""><h4>{0}</h4></td></tr>", AbsoluteCommon.DB.RSField(oReader, "Title").ToString())
+                    ltrService.Text = ltrService.Text & String.Format("<tr><td align=""left"" valign=""top""><h4>{0}</h4></td></tr>", AbsoluteCommon.DB.RSField(oReader, "Title"))
                 End If
                 If (oReader("ImageURL").ToString() <> "") Then
                     If (oReader("Description").ToString() <> "") Then
                         strImageUrl = String.Format("<img src=""{0}"" width=""80"" height=""80"" alt="""" />", oReader("ImageURL").ToString())
-                        ltrService.Text &= String.Format("<tr><td align=""left"" valign=""top""><table cellpadding=""0"" cellspacing=""0"" width=""100%""><tr><td align=""left"" valign=""top"">{0}</td><td align=""left"" valign=""top"">{1}</td></tr></table></td></tr>", strImageUrl, AbsoluteCommon.DB.RSField(oReader, "Description").ToString())
+                        ltrService.Text &= String.Format("<tr><td align=""left"" valign=""top""><table cellpadding=""0"" cellspacing=""0"" width=""100%""><tr><td align=""left"" valign=""top"">{0}</td><td align=""left"" valign=""top"">{1}</td></tr></table></td></tr>", strImageUrl, AbsoluteCommon.DB.RSField(oReader, "Description"))
                     End If
                 Else
                     If (oReader("Description").ToString() <> "") Then
-                        ltrService.Text &= String.Format("<tr><td align=""left"" valign=""top"">{0}</td></tr>", AbsoluteCommon.DB.RSField(oReader, "Description").ToString())
+                        ltrService.Text &= String.Format("<tr><td align=""left"" valign=""top"">{0}</td></tr>", AbsoluteCommon.DB.RSField(oReader, "Description"))
                     End If
                 End If
 

@@ -48,11 +48,11 @@ Partial Class SignUp
 
     Protected Sub btnForgotPwd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnForgotPwd.Click
 
-        Dim vEmail As String = txtForgotEMail.Text.ToString()
+        Dim vEmail As String = txtForgotEMail.Text
         Dim strSQL As String = String.Empty
         Try
 
-            If Not String.IsNullOrEmpty(vEmail.ToString()) Then
+            If Not String.IsNullOrEmpty(vEmail) Then
                 strSQL = String.Format("SELECT Email,Password FROM tblUsers  Where Email={0}", CommonLogic.SQuote(vEmail))
                 Dim rs As IDataReader = DB.GetRS(strSQL)
                 If (rs.Read()) Then
@@ -102,15 +102,15 @@ Partial Class SignUp
 
     End Sub
     Protected Sub btnSignUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSignUp.Click
-        Dim uname As String = txtUserName.Text.ToString()
-        Dim pwd As String = txtPassword.Text.ToString()
+        Dim uname As String = txtUserName.Text
+        Dim pwd As String = txtPassword.Text
         Dim sqlst As String = String.Empty
         Try
             If (Not String.IsNullOrEmpty(uname) And Not String.IsNullOrEmpty(pwd)) Then
                 sqlst = " SELECT UserID,Email,Password,Roles  FROM tblUsers  WHERE Email=" + CommonLogic.SQuote(uname) + " And Password=" + CommonLogic.SQuote(pwd)
                 Dim rs As IDataReader = DB.GetRS(sqlst)
                 If (rs.Read()) Then
-                    If (DB.RSField(rs, "Email").ToLower() = uname.ToLower() AndAlso DB.RSField(rs, "Password").ToString() = pwd) Then
+                    If (DB.RSField(rs, "Email").ToLower() = uname.ToLower() AndAlso DB.RSField(rs, "Password") = pwd) Then
                         Session("UserID") = rs("UserID").ToString()
                         Session("EMail") = rs("Email").ToString()
                         Session("RoleID") = rs("Roles").ToString()

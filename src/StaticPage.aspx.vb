@@ -94,7 +94,7 @@ Partial Public Class StaticPage
                 txtPageName.Text = DB.RSField(dr, "Name")
                 Editor.Text = DB.RSField(dr, "Description")
                 If dr("Icon").ToString() <> "" Then
-                    ltrIcon.Text = String.Format("<img src=""{0}"" width=""{1}"" height=""{2}"" />", DB.RSField(dr, "Icon"), DB.RSField(dr, "IconSize").ToString().Substring(0, 1), DB.RSField(dr, "IconSize").ToString().Substring(2, 3))
+                    ltrIcon.Text = String.Format("<img src=""{0}"" width=""{1}"" height=""{2}"" />", DB.RSField(dr, "Icon"), DB.RSField(dr, "IconSize").Substring(0, 1), DB.RSField(dr, "IconSize").Substring(2, 3))
 
 
                 End If
@@ -153,7 +153,7 @@ Partial Public Class StaticPage
                 Dim fileParts As String() = filePath.Split("\"c)
                 FileNameseo = Path.GetFileName(fileParts(fileParts.Length - 1))
                 If String.IsNullOrEmpty(FileNameseo) OrElse FileNameseo.Trim("."c).Length = 0 OrElse FileNameseo.IndexOfAny(Path.GetInvalidFileNameChars()) >= 0 Then
-                    aMsgBox("Not a Image File \n Your File type is : " + PageIcon.PostedFile.ContentType.ToString)
+                    aMsgBox("Not a Image File \n Your File type is : " + PageIcon.PostedFile.ContentType)
                     Exit Sub
                 End If
                 savePath = "images/pageicon/" + FileNameseo
@@ -169,7 +169,7 @@ Partial Public Class StaticPage
                     Exit Sub
                 End If
                 If PageIcon.PostedFile.ContentLength > 0 AndAlso InStr(PageIcon.PostedFile.ContentType.ToLower, "image") = 0 Then
-                    aMsgBox("Not a Image File \n Your File type is : " + PageIcon.PostedFile.ContentType.ToString)
+                    aMsgBox("Not a Image File \n Your File type is : " + PageIcon.PostedFile.ContentType)
                     Exit Sub
                 End If
                 If PageIcon.PostedFile.ContentLength > 512000 Then
@@ -182,11 +182,11 @@ Partial Public Class StaticPage
 
             If ViewState("PageIndex") = "0" Then
 
-                If savePath.ToString() <> "" Then
+                If savePath <> "" Then
 
                     sSql = " INSERT INTO tbl_Master_StaticPage(Name,Description,Icon,IconSize,CreatedBy) VALUES (" +
                                 CommonLogic.SQuote(txtPageName.Text) + "," + CommonLogic.SQuote(Editor.Text) + ", " + CommonLogic.SQuote(savePath) + "," + CommonLogic.SQuote(ddlIconSize.SelectedValue) + "," + CommonLogic.SQuote(UserID) + ")"
-                    ltrIcon.Text = String.Format("<img src=""{0}"" width=""{1}"" height=""{2}"" />", savePath, ddlIconSize.SelectedValue.ToString().Substring(0, 1), ddlIconSize.SelectedValue.ToString().Substring(2, 3))
+                    ltrIcon.Text = String.Format("<img src=""{0}"" width=""{1}"" height=""{2}"" />", savePath, ddlIconSize.SelectedValue.Substring(0, 1), ddlIconSize.SelectedValue.Substring(2, 3))
                 Else
                     sSql = " INSERT INTO tbl_Master_StaticPage(Name,Description,CreatedBy) VALUES (" +
                                 CommonLogic.SQuote(txtPageName.Text) + "," + CommonLogic.SQuote(Editor.Text) + ", " + CommonLogic.SQuote(UserID) + ")"
@@ -203,10 +203,10 @@ Partial Public Class StaticPage
                    " , ModifiedBy= " + CommonLogic.SQuote(UserID) +
                     " , ModifiedDt= " + CommonLogic.SQuote(Date.Now.ToString()) +
                     " "
-                If savePath.ToString() <> "" Then
+                If savePath <> "" Then
 
                     sSql = sSql + " ,Icon= " + CommonLogic.SQuote(savePath) + " ,IconSize= " + CommonLogic.SQuote(ddlIconSize.SelectedValue) + " "
-                    ltrIcon.Text = String.Format("<img src=""{0}"" width=""{1}"" height=""{2}"" />", savePath, ddlIconSize.SelectedValue.ToString().Substring(0, 1), ddlIconSize.SelectedValue.ToString().Substring(2, 3))
+                    ltrIcon.Text = String.Format("<img src=""{0}"" width=""{1}"" height=""{2}"" />", savePath, ddlIconSize.SelectedValue.Substring(0, 1), ddlIconSize.SelectedValue.Substring(2, 3))
                 End If
 
                 sSql = sSql + "WHERE PageID=" + CLng(ViewState("PageIndex")).ToString()

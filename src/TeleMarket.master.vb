@@ -64,12 +64,12 @@ Public Class TeleMarket
             ' markup default.
             If dtrData.Read() Then
                 ' A null or empty logo produces a header with the name only and no image tag.
-                If String.IsNullOrEmpty(DB.RSField(dtrData, "Logo").ToString()) = False Then
+                If String.IsNullOrEmpty(DB.RSField(dtrData, "Logo")) = False Then
                     ' Every database value is encoded before it goes into the markup, as an
                     ' attribute or as element text.
-                    ltrCompanyInfo.Text = "<img src=""" & HttpUtility.HtmlAttributeEncode(DB.RSField(dtrData, "Logo").ToString()) & """ alt=""" & HttpUtility.HtmlAttributeEncode(DB.RSField(dtrData, "LogoAltText").ToString()) & """>&nbsp;&nbsp;<h2 class=""header"">" & HttpUtility.HtmlEncode(DB.RSField(dtrData, "CompanyName").ToString()) & "</h2>"
+                    ltrCompanyInfo.Text = "<img src=""" & HttpUtility.HtmlAttributeEncode(DB.RSField(dtrData, "Logo")) & """ alt=""" & HttpUtility.HtmlAttributeEncode(DB.RSField(dtrData, "LogoAltText")) & """>&nbsp;&nbsp;<h2 class=""header"">" & HttpUtility.HtmlEncode(DB.RSField(dtrData, "CompanyName")) & "</h2>"
                 Else
-                    ltrCompanyInfo.Text = "<h2 class=""header"">" & HttpUtility.HtmlEncode(DB.RSField(dtrData, "CompanyName").ToString()) & "</h2>"
+                    ltrCompanyInfo.Text = "<h2 class=""header"">" & HttpUtility.HtmlEncode(DB.RSField(dtrData, "CompanyName")) & "</h2>"
                 End If
             End If
         Catch ex As Exception
@@ -122,7 +122,7 @@ Public Class TeleMarket
                 _sql = String.Format("SELECT FirstName,LastName FROM tblUserDetails WHERE UserID={0}", CLng(CommonLogic.Session("UserID")))
                 Dim dr As IDataReader = DB.GetRS(_sql)
                 If (dr.Read()) Then
-                    ltrWelcome.Text = "Welcome " & HttpUtility.HtmlEncode(DB.RSField(dr, "FirstName").ToString()) & " " & HttpUtility.HtmlEncode(DB.RSField(dr, "LastName").ToString())
+                    ltrWelcome.Text = "Welcome " & HttpUtility.HtmlEncode(DB.RSField(dr, "FirstName")) & " " & HttpUtility.HtmlEncode(DB.RSField(dr, "LastName"))
                 Else
                     ltrWelcome.Text = HttpUtility.HtmlEncode(CommonLogic.Session("EMail"))
                 End If

@@ -73,8 +73,8 @@ Partial Class UC_AppointmentList
                     ltr.Text = IIf(Not DB.RSField(RS, "FirstName") = "", DB.RSField(RS, "FirstName") & " " & DB.RSField(RS, "LastName"), DB.RSField(RS, "CompanyName"))
                 End If
 
-                If AppDate.ToString <> "" Or AppTime.ToString <> "00:00" Then
-                    ltrAppDate.Text = Format(CDate(AppDate.ToString), MarketingLogic.GetMarketingDateFormat) & " " & AppTime.ToString
+                If AppDate <> "" Or AppTime <> "00:00" Then
+                    ltrAppDate.Text = Format(CDate(AppDate), MarketingLogic.GetMarketingDateFormat) & " " & AppTime
                 End If
 
                 strSQL = "SELECT DL.FirstName,DL.LastName,US.Email FROM tblUsers AS US, tblUserDetails DL  WHERE US.DelFlg=False AND US.UserID =DL.UserID AND US.UserID = " & OperatorID
@@ -167,7 +167,7 @@ Partial Class UC_AppointmentList
     Protected Sub gMain_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles gMain.Sorting
         Try
             gMain.EditIndex = -1
-            ViewState("Sort") = e.SortExpression.ToString
+            ViewState("Sort") = e.SortExpression
             If ViewState("SortOrder").ToString = "ASC" Then
                 ViewState("SortOrder") = "DESC"
             Else

@@ -44,8 +44,8 @@ Partial Class UC_HolidayCalendar
                     eventDate = ds.Tables(0).Rows(j).Item("MonthName").ToString & "/" & ds.Tables(0).Rows(j).Item("DayName").ToString & "/" & Scheduler.SelectedDate.Year.ToString
 
                     dr = dt.NewRow
-                    dr.Item("EventDate") = Format(DateTime.Parse(eventDate.ToString), MarketingLogic.GetMarketingDateFormat)
-                    dr.Item("EventHeader") = eventHead.ToString
+                    dr.Item("EventDate") = Format(DateTime.Parse(eventDate), MarketingLogic.GetMarketingDateFormat)
+                    dr.Item("EventHeader") = eventHead
                     dt.Rows.Add(dr)
                     sbMon.Append(ds.Tables(0).Rows(j).Item("MonthName").ToString & "/" & ds.Tables(0).Rows(j).Item("DayName").ToString & ";")
                 End If
@@ -60,7 +60,7 @@ Partial Class UC_HolidayCalendar
         Dim holidayList As String = String.Empty
         Dim strSQL As String = String.Empty
         Try
-            strSQL = String.Format("SELECT [Name],[Description] FROM tblHoliday WHERE DelFlg=False AND MonthName ={0} AND DayName={1}", CommonLogic.SQuote(hMonth.ToString), CommonLogic.SQuote(hDay.ToString))
+            strSQL = String.Format("SELECT [Name],[Description] FROM tblHoliday WHERE DelFlg=False AND MonthName ={0} AND DayName={1}", CommonLogic.SQuote(hMonth), CommonLogic.SQuote(hDay))
             Dim RS As IDataReader = DB.GetRS(strSQL)
             While RS.Read
                 holidayList = holidayList & "<font class=""holidayList"">" & RS("Name").ToString & "</font><br/>"

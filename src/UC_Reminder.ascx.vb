@@ -44,8 +44,8 @@ Partial Class UC_Reminder
                     eventDate = ds.Tables(0).Rows(j).Item("ReminderDate").ToString
 
                     dr = dt.NewRow
-                    dr.Item("EventDate") = Format(DateTime.Parse(eventDate.ToString), MarketingLogic.GetMarketingDateFormat)
-                    dr.Item("EventHeader") = eventHead.ToString
+                    dr.Item("EventDate") = Format(DateTime.Parse(eventDate), MarketingLogic.GetMarketingDateFormat)
+                    dr.Item("EventHeader") = eventHead
                     dt.Rows.Add(dr)
                     sbMon.Append(ds.Tables(0).Rows(j).Item("ReminderDate").ToString & ";")
                 End If
@@ -60,7 +60,7 @@ Partial Class UC_Reminder
         Dim reminderList As String = String.Empty
         Dim strSQL As String = String.Empty
         Try
-            strSQL = String.Format(" SELECT [Name],[Description] FROM tblReminder WHERE DelFlg=False AND [ReminderDate] = #{0}# ORDER BY ReminderDate ", Format(DateTime.Parse(rDate.ToString), MarketingLogic.GetMarketingDateFormat))
+            strSQL = String.Format(" SELECT [Name],[Description] FROM tblReminder WHERE DelFlg=False AND [ReminderDate] = #{0}# ORDER BY ReminderDate ", Format(DateTime.Parse(rDate), MarketingLogic.GetMarketingDateFormat))
             Dim RS As IDataReader = DB.GetRS(strSQL)
             While RS.Read
                 reminderList = reminderList & "<font class=""holidayList"">" & RS("Name").ToString & "</font><br/>"

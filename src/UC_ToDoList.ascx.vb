@@ -61,7 +61,7 @@ Partial Class UC_ToDoList
                 strOldDate = e.Row.DataItem("CallOn").ToString
                 ' A null CallOn becomes an empty string, which leaves the cell blank instead of
                 ' failing the date conversion.
-                If strOldDate.ToString <> "" Then
+                If strOldDate <> "" Then
                     ltrCallon.Text = Format(Convert.ToDateTime(strOldDate), MarketingLogic.GetMarketingDateFormat)
                 End If
 

@@ -163,7 +163,7 @@ Partial Public Class Users
     Protected Sub gMain_Sorting(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles gMain.Sorting
         Try
             gMain.EditIndex = -1
-            ViewState("Sort") = e.SortExpression.ToString()
+            ViewState("Sort") = e.SortExpression
             If ViewState("SortOrder").ToString() = "ASC" Then
                 ViewState("SortOrder") = "DESC"
             Else

@@ -58,23 +58,23 @@ Public Class OurClient
             dr = GetRS(sql)
             ltrOurClient.Text = "<table cellpadding=""0"" cellspacing=""0"" width=""100%"">"
             While dr.Read()
-                ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top""><a name=""{0}"" id=""{0}""></a></td></tr>", RSField(dr, "ClientID").ToString())
+                ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top""><a name=""{0}"" id=""{0}""></a></td></tr>", RSField(dr, "ClientID"))
                 If dr("LogoURL").ToString() <> "" Then
                     If dr("Description").ToString() = "" Then
                         img = String.Format("<img src=""{0}"" width=""80"" height=""80"" alt="""" />", dr("LogoURL").ToString())
-                        ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top"">{0}</td></tr>", img.ToString())
+                        ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top"">{0}</td></tr>", img)
                     End If
                 End If
 
-                ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top""><h3>{0}</h3></td></tr>", RSField(dr, "Name").ToString())
+                ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top""><h3>{0}</h3></td></tr>", RSField(dr, "Name"))
                 If dr("LogoURL").ToString() <> "" Then
                     If dr("Description").ToString() <> "" Then
                         img = String.Format("<img src=""{0}"" width=""80"" height=""80"" alt="""" />", dr("LogoURL").ToString())
-                        ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top"">{0}&nbsp;&nbsp;&nbsp;{1}</td></tr>", img, RSField(dr, "Description").ToString())
+                        ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top"">{0}&nbsp;&nbsp;&nbsp;{1}</td></tr>", img, RSField(dr, "Description"))
                     End If
                 Else
                     If dr("Description").ToString() <> "" Then
-                        ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top"">{0}</td></tr>", RSField(dr, "Description").ToString())
+                        ltrOurClient.Text = ltrOurClient.Text + String.Format("<tr><td align=""left"" valign=""top"">{0}</td></tr>", RSField(dr, "Description"))
                     End If
                 End If
                 ltrOurClient.Text = ltrOurClient.Text + "<tr><td align=""left"" valign=""top"">&nbsp;</td></tr>"

@@ -68,8 +68,8 @@ Partial Public Class UC_followerlist
                 Dim ReminderMe As String = e.Row.DataItem("ReminderMe").ToString
                 Dim ReminderTime As String = e.Row.DataItem("ReminderTime").ToString
                 ' The reminder is shown when either a date is present or the time is not "00:00".
-                If ReminderMe.ToString <> "" Or ReminderTime <> "00:00" Then
-                    ltrReminder.Text = If(ReminderMe.ToString <> "", Format(CDate(ReminderMe.ToString), MarketingLogic.GetMarketingDateFormat()) & " ", "") & ReminderTime.ToString
+                If ReminderMe <> "" Or ReminderTime <> "00:00" Then
+                    ltrReminder.Text = If(ReminderMe <> "", Format(CDate(ReminderMe), MarketingLogic.GetMarketingDateFormat()) & " ", "") & ReminderTime
                 End If
                 ' Each data row runs three lookups, for client, response type and operator.
                 strSQL = "SELECT FirstName,LastName,Email,CompanyName FROM tblClient WHERE DelFlg=False AND ClientID= " & ClientID
@@ -108,7 +108,7 @@ Partial Public Class UC_followerlist
     Protected Sub gMain_Sorting(sender As Object, e As System.Web.UI.WebControls.GridViewSortEventArgs) Handles gMain.Sorting
         Try
             gMain.EditIndex = -1
-            ViewState("Sort") = e.SortExpression.ToString()
+            ViewState("Sort") = e.SortExpression
             ' The direction flips on every sort click, even when the column changes. After an ASC
             ' sort, clicking a new column gives DESC.
             If ViewState("SortOrder").ToString = "ASC" Then
