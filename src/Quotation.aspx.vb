@@ -11,7 +11,7 @@ Partial Public Class Quotation
     Inherits System.Web.UI.Page
     Protected UserID As String
     Protected EmailID As String
-    Protected LogID As String
+    Protected CustID As String
     ''' <summary>
     ''' Maps each stored relative path to the uploaded file's own name. It lives for one request
     ''' only, so names are known only for files saved in this postback.
@@ -41,7 +41,7 @@ Partial Public Class Quotation
         Try
             UserID = CommonLogic.Session("UserID")
             EmailID = CommonLogic.Session("Email")
-            LogID = CommonLogic.QueryString("cid")
+            CustID = CommonLogic.QueryString("cid")
             If String.IsNullOrEmpty(UserID) Then
                 Response.Redirect("SignUp.aspx")
             End If
@@ -54,7 +54,7 @@ Partial Public Class Quotation
             End If
             ' Runs on postbacks too, so while cid is in the query string, To stays locked to the
             ' client's address and Save stays disabled.
-            If Not String.IsNullOrEmpty(LogID) Then
+            If Not String.IsNullOrEmpty(CustID) Then
                 getQuotation()
             End If
         Catch ex As Exception
@@ -80,7 +80,7 @@ Partial Public Class Quotation
     Protected Sub getQuotation()
         Dim strPSSQL As String = String.Empty
         Try
-            strPSSQL = "SELECT Email FROM tblClient WHERE ClientID=" & Integer.Parse(LogID)
+            strPSSQL = "SELECT Email FROM tblClient WHERE ClientID=" & Integer.Parse(CustID)
             Dim dtClient As IDataReader = DB.GetRS(strPSSQL)
             If dtClient.Read() Then
                 txtTo.Text = DB.RSField(dtClient, "Email")
@@ -187,25 +187,24 @@ Partial Public Class Quotation
             msg.IsBodyHtml = CBool(rbHTML.SelectedValue)
             msg.Subject = txtSubject.Text
             msg.Body = Editor.Text
-            ' ccStr holds the BCC box and feeds msg.Bcc; bccStr below holds the CC box and feeds
-            ' msg.CC. Entries are split on comma or semicolon, and any that fail ValidateEmail are
-            ' dropped without notice.
-            ccStr = txtBCC.Value
-            If ccStr.Length > 0 Then
-                For Each ccm As String In ccStr.Split(","c, ";"c)
-                    Dim chkEmail As Boolean = MarketingLogic.ValidateEmail(ccm)
-                    If chkEmail Then
-                        msg.Bcc.Add(New MailAddress(ccm))
-                    End If
-                Next
-            End If
-
-            bccStr = txtCC.Value
+            ' Entries of the BCC and CC boxes are split on comma or semicolon, and any that fail
+            ' ValidateEmail are dropped without notice.
+            bccStr = txtBCC.Value
             If bccStr.Length > 0 Then
                 For Each bccm As String In bccStr.Split(","c, ";"c)
                     Dim chkEmail As Boolean = MarketingLogic.ValidateEmail(bccm)
                     If chkEmail Then
-                        msg.CC.Add(New MailAddress(bccm))
+                        msg.Bcc.Add(New MailAddress(bccm))
+                    End If
+                Next
+            End If
+
+            ccStr = txtCC.Value
+            If ccStr.Length > 0 Then
+                For Each ccm As String In ccStr.Split(","c, ";"c)
+                    Dim chkEmail As Boolean = MarketingLogic.ValidateEmail(ccm)
+                    If chkEmail Then
+                        msg.CC.Add(New MailAddress(ccm))
                     End If
                 Next
             End If
@@ -303,17 +302,17 @@ Partial Public Class Quotation
         Dim strPSSQL As String = String.Empty
         Try
             strPSSQL = "SELECT QuotationID,To,CC,BCC,Subject,Body,Sender,IsHTML FROM tbl_Master_Quotation WHERE DelFlg=False AND [QuotationID]=" & Integer.Parse(iden)
-            Dim dtFaq As IDataReader = DB.GetRS(strPSSQL)
-            If dtFaq.Read() Then
-                txtTo.Text = DB.RSField(dtFaq, "To")
-                txtCC.Value = DB.RSField(dtFaq, "CC")
-                txtBCC.Value = DB.RSField(dtFaq, "BCC")
-                txtSubject.Text = DB.RSField(dtFaq, "Subject")
-                Editor.Text = DB.RSField(dtFaq, "Body")
-                txtSender.Text = DB.RSField(dtFaq, "Sender")
+            Dim drQuotation As IDataReader = DB.GetRS(strPSSQL)
+            If drQuotation.Read() Then
+                txtTo.Text = DB.RSField(drQuotation, "To")
+                txtCC.Value = DB.RSField(drQuotation, "CC")
+                txtBCC.Value = DB.RSField(drQuotation, "BCC")
+                txtSubject.Text = DB.RSField(drQuotation, "Subject")
+                Editor.Text = DB.RSField(drQuotation, "Body")
+                txtSender.Text = DB.RSField(drQuotation, "Sender")
                 ' A value matching no rbHTML item throws, and the button caption below then stays
                 ' unchanged.
-                rbHTML.SelectedValue = DB.RSField(dtFaq, "IsHTML")
+                rbHTML.SelectedValue = DB.RSField(drQuotation, "IsHTML")
                 btnSave.Text = "Update Quotation"
             End If
         Catch ex As Exception
