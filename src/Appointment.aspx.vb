@@ -127,9 +127,9 @@ Partial Public Class Appointment
 
                 'Fetch customer name
                 strsql = "SELECT FirstName,LastName,Email,CompanyName FROM tblClient WHERE DelFlg=False AND ClientID= " & strCustID
-                Dim dr1 As IDataReader = DB.GetRS(strsql)
-                If (dr1.Read) Then
-                    ltrClient.Text = IIf(DB.RSField(dr1, "FirstName") <> "", DB.RSField(dr1, "FirstName") & " " & DB.RSField(dr1, "LastName"), DB.RSField(dr1, "CompanyName"))
+                Dim drClient As IDataReader = DB.GetRS(strsql)
+                If (drClient.Read) Then
+                    ltrClient.Text = IIf(DB.RSField(drClient, "FirstName") <> "", DB.RSField(drClient, "FirstName") & " " & DB.RSField(drClient, "LastName"), DB.RSField(drClient, "CompanyName"))
                 End If
 
                 'appdateTime
@@ -139,16 +139,16 @@ Partial Public Class Appointment
 
                 'Operator
                 strsql = "SELECT DL.FirstName,DL.LastName,US.Email FROM tblUsers AS US, tblUserDetails DL  WHERE US.DelFlg=False AND US.UserID =DL.UserID AND US.UserID = " & strOperator
-                Dim dr2 As IDataReader = DB.GetRS(strsql)
-                If (dr2.Read) Then
-                    ltrOperator.Text = IIf(DB.RSField(dr2, "FirstName") <> "", DB.RSField(dr2, "FirstName") & " " & DB.RSField(dr2, "LastName"), DB.RSField(dr2, "Email"))
+                Dim drOperator As IDataReader = DB.GetRS(strsql)
+                If (drOperator.Read) Then
+                    ltrOperator.Text = IIf(DB.RSField(drOperator, "FirstName") <> "", DB.RSField(drOperator, "FirstName") & " " & DB.RSField(drOperator, "LastName"), DB.RSField(drOperator, "Email"))
                 End If
 
                 'Created Details
                 strsql = "SELECT DL.FirstName,DL.LastName,US.Email FROM tblUsers AS US, tblUserDetails DL  WHERE US.DelFlg=False AND US.UserID =DL.UserID AND US.UserID = " & strCreatedBy
-                Dim dr As IDataReader = DB.GetRS(strsql)
-                If (dr.Read) Then
-                    ltrCreatedBy.Text = IIf(DB.RSField(dr, "FirstName") <> "", DB.RSField(dr, "FirstName") & " " & DB.RSField(dr, "LastName"), DB.RSField(dr, "Email"))
+                Dim drCreatedBy As IDataReader = DB.GetRS(strsql)
+                If (drCreatedBy.Read) Then
+                    ltrCreatedBy.Text = IIf(DB.RSField(drCreatedBy, "FirstName") <> "", DB.RSField(drCreatedBy, "FirstName") & " " & DB.RSField(drCreatedBy, "LastName"), DB.RSField(drCreatedBy, "Email"))
                 End If
 
                 'status

@@ -99,16 +99,16 @@ Partial Public Class ClientList
     End Sub
 
     Protected Sub gMain_RowCommand(ByVal sender As Object, ByVal e As GridViewCommandEventArgs) Handles gMain.RowCommand
-        Dim strProdID As String = String.Empty
+        Dim strClientID As String = String.Empty
         Try
             If e.CommandName = "DeleteItem" Then
                 gMain.EditIndex = -1
-                strProdID = e.CommandArgument.ToString
-                deleteRow(strProdID)
+                strClientID = e.CommandArgument.ToString
+                deleteRow(strClientID)
             ElseIf e.CommandName = "EditItem" Then
                 gMain.EditIndex = -1
-                strProdID = e.CommandArgument.ToString
-                Response.Redirect("Client.aspx?cid=" & strProdID)
+                strClientID = e.CommandArgument.ToString
+                Response.Redirect("Client.aspx?cid=" & strClientID)
             End If
         Catch ex As Exception 'Do nothing
         End Try

@@ -75,13 +75,13 @@ Public Class Holiday
         Dim sql As String = String.Empty
         Try
             sql = "SELECT Name,Description,MonthName,DayName FROM tblHoliday WHERE HolidayID = " & ToRecordID(ViewState("Index"))
-            Dim ahRS As IDataReader = DB.GetRS(sql)
+            Dim rs As IDataReader = DB.GetRS(sql)
             ' If no row matches the ID, the form keeps its current values.
-            If ahRS.Read() Then
-                txtName.Text = DB.RSField(ahRS, "Name")
-                txtDescription.Value = DB.RSField(ahRS, "Description")
-                ddlMonth.SelectedValue = DB.RSField(ahRS, "MonthName")
-                ddlDay.SelectedValue = DB.RSField(ahRS, "DayName")
+            If rs.Read() Then
+                txtName.Text = DB.RSField(rs, "Name")
+                txtDescription.Value = DB.RSField(rs, "Description")
+                ddlMonth.SelectedValue = DB.RSField(rs, "MonthName")
+                ddlDay.SelectedValue = DB.RSField(rs, "DayName")
             End If
         Catch ex As Exception
 

@@ -76,18 +76,18 @@ Partial Public Class Newsletter
 
     Protected Sub btnSubmit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSubmit.Click
 
-        Dim file_Renamed = String.Empty
+        Dim fileName = String.Empty
         Dim filepath = String.Empty
         Dim path = String.Empty
 
         If (attachFile.FileName.Length > 0 AndAlso attachFile.PostedFile.ContentLength < 512000) Then
-            file_Renamed = attachFile.FileName.Split("\")(attachFile.FileName.Split("\").Length - 1)
-            filepath = SaveAttachment(attachFile, file_Renamed)
+            fileName = attachFile.FileName.Split("\")(attachFile.FileName.Split("\").Length - 1)
+            filepath = SaveAttachment(attachFile, fileName)
             path = filepath
         End If
         If (attachFile1.FileName.Length > 0 AndAlso attachFile1.PostedFile.ContentLength < 512000) Then
-            file_Renamed = attachFile1.FileName.Split("\")(attachFile1.FileName.Split("\").Length - 1)
-            filepath = SaveAttachment(attachFile1, file_Renamed)
+            fileName = attachFile1.FileName.Split("\")(attachFile1.FileName.Split("\").Length - 1)
+            filepath = SaveAttachment(attachFile1, fileName)
 
             If path <> "" Then
                 path = path & "," & filepath
@@ -97,8 +97,8 @@ Partial Public Class Newsletter
 
         End If
         If (attachFile2.FileName.Length > 0 AndAlso attachFile2.PostedFile.ContentLength < 512000) Then
-            file_Renamed = attachFile2.FileName.Split("\")(attachFile2.FileName.Split("\").Length - 1)
-            filepath = SaveAttachment(attachFile2, file_Renamed)
+            fileName = attachFile2.FileName.Split("\")(attachFile2.FileName.Split("\").Length - 1)
+            filepath = SaveAttachment(attachFile2, fileName)
             If path <> "" Then
                 path = path & "," & filepath
             Else
@@ -106,8 +106,8 @@ Partial Public Class Newsletter
             End If
         End If
         If (attachFile3.FileName.Length > 0 AndAlso attachFile3.PostedFile.ContentLength < 512000) Then
-            file_Renamed = attachFile3.FileName.Split("\")(attachFile3.FileName.Split("\").Length - 1)
-            filepath = SaveAttachment(attachFile3, file_Renamed)
+            fileName = attachFile3.FileName.Split("\")(attachFile3.FileName.Split("\").Length - 1)
+            filepath = SaveAttachment(attachFile3, fileName)
             If path <> "" Then
                 path = path & "," & filepath
             Else
@@ -115,8 +115,8 @@ Partial Public Class Newsletter
             End If
         End If
         If (attachFile4.FileName.Length > 0 AndAlso attachFile4.PostedFile.ContentLength < 512000) Then
-            file_Renamed = attachFile4.FileName.Split("\")(attachFile4.FileName.Split("\").Length - 1)
-            filepath = SaveAttachment(attachFile4, file_Renamed)
+            fileName = attachFile4.FileName.Split("\")(attachFile4.FileName.Split("\").Length - 1)
+            filepath = SaveAttachment(attachFile4, fileName)
             If path <> "" Then
                 path = path & "," & filepath
             Else

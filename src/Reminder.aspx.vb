@@ -34,12 +34,12 @@ Public Class Reminder
     ''' show a message box in the browser
     ''' </summary>
     Private Sub aMsgBox(ByVal strMsg As String, Optional ByVal strReturnURL As String = "")
-        Dim str1 As New StringBuilder()
-        str1.Append("alert('" + strMsg + "');")
+        Dim sb As New StringBuilder()
+        sb.Append("alert('" + strMsg + "');")
         If (Not (strReturnURL = "")) Then
-            str1.Append("window.location='" + strReturnURL + "';")
+            sb.Append("window.location='" + strReturnURL + "';")
         End If
-        System.Web.UI.ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", str1.ToString(), True)
+        System.Web.UI.ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", sb.ToString(), True)
     End Sub
 
     'to get reminder by ID
@@ -142,7 +142,7 @@ Public Class Reminder
     ''' Add new record or update the reminder
     ''' </summary>
     Protected Sub btnSubmit_Click(sender As Object, e As System.EventArgs) Handles btnSubmit.Click
-        Dim sb As String = String.Empty
+        Dim strSQL As String = String.Empty
         Dim rDate As String = String.Empty
         Try
             rDate = AbsoluteCommon.CommonLogic.Form("ReminderDate")
@@ -160,23 +160,23 @@ Public Class Reminder
                 Exit Sub
             End If
             If (ViewState("Index") = "0") Then
-                sb = "INSERT INTO tblReminder(Name,Description,ReminderDate,CreatedBy)VALUES(  " _
+                strSQL = "INSERT INTO tblReminder(Name,Description,ReminderDate,CreatedBy)VALUES(  " _
                & AbsoluteCommon.CommonLogic.SQuote(txtName.Text) & ", " & AbsoluteCommon.CommonLogic.SQuote(txtDescription.Value) _
                & "," & AbsoluteCommon.CommonLogic.SQuote(rDate) & "," & AbsoluteCommon.CommonLogic.SQuote(UserID) & " )"
-                AbsoluteCommon.DB.ExecuteSQL(sb)
+                AbsoluteCommon.DB.ExecuteSQL(strSQL)
                 'to display latest result set
                 doPaging()
                 ResetForm()
                 aMsgBox(AbsoluteCommon.MarketingLogic.GetResourceItem("CreatedReminder.msg"))
 
             Else
-                sb = "UPDATE tblReminder SET Name= " & AbsoluteCommon.CommonLogic.SQuote(txtName.Text) & ", " & " Description = " _
+                strSQL = "UPDATE tblReminder SET Name= " & AbsoluteCommon.CommonLogic.SQuote(txtName.Text) & ", " & " Description = " _
                & AbsoluteCommon.CommonLogic.SQuote(txtDescription.Value) & ", " & " ReminderDate =  " _
                & AbsoluteCommon.CommonLogic.SQuote(rDate) & "," & " ModifiedBy = " & AbsoluteCommon.CommonLogic.SQuote(UserID) & " ," _
                & " ModifiedDt= " & AbsoluteCommon.CommonLogic.SQuote(System.DateTime.Now.ToString()) & " " _
                & " WHERE ReminderID = " & CLng(ViewState("Index"))
 
-                AbsoluteCommon.DB.ExecuteSQL(sb)
+                AbsoluteCommon.DB.ExecuteSQL(strSQL)
                 'to display latest result set
                 doPaging()
                 ResetForm()

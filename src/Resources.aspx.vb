@@ -29,7 +29,7 @@ Partial Class Resources
             ViewState("Sort") = "ResourceName"
             ViewState("SortOrder") = "ASC"
             ViewState("SQLString") = selectSQL
-            buildGridData(buildGridData())
+            buildGridData(getGridData())
         End If
     End Sub
 
@@ -124,7 +124,7 @@ Partial Class Resources
         End Try
 
     End Sub
-    Protected Function buildGridData() As System.Data.DataSet
+    Protected Function getGridData() As System.Data.DataSet
         Dim strSQL As String = ViewState("SQLString").ToString
 
         Try
@@ -156,7 +156,7 @@ Partial Class Resources
     End Sub
     Protected Sub gMain_RowEditing(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewEditEventArgs) Handles gMain.RowEditing
         gMain.EditIndex = e.NewEditIndex
-        buildGridData(buildGridData())
+        buildGridData(getGridData())
     End Sub
     Protected Sub gMain_RowUpdating(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewUpdateEventArgs) Handles gMain.RowUpdating
         Dim sql As String = String.Empty
@@ -165,7 +165,7 @@ Partial Class Resources
             sql = "UPDATE tbl_Master_Resources SET [ResourceValue] =" + CommonLogic.SQuote(ResourceValue.Text) + " WHERE [ResourceID]= " + gMain.DataKeys(e.RowIndex).Value.ToString()
             DB.ExecuteSQL(sql)
             gMain.EditIndex = -1
-            buildGridData(buildGridData())
+            buildGridData(getGridData())
         Catch ex As Exception
 
         End Try
@@ -173,7 +173,7 @@ Partial Class Resources
     Protected Sub gMain_RowCancelingEdit(ByVal sender As System.Object, ByVal e As System.Web.UI.WebControls.GridViewCancelEditEventArgs) Handles gMain.RowCancelingEdit
         Try
             gMain.EditIndex = -1
-            buildGridData(buildGridData())
+            buildGridData(getGridData())
         Catch ex As Exception
             gMain.EditIndex = -1
         End Try
@@ -182,10 +182,10 @@ Partial Class Resources
         Try
             gMain.EditIndex = -1
             gMain.PageIndex = e.NewPageIndex
-            buildGridData(buildGridData())
+            buildGridData(getGridData())
         Catch ex As Exception
             gMain.PageIndex = 0
-            buildGridData(buildGridData())
+            buildGridData(getGridData())
         End Try
     End Sub
 
@@ -198,7 +198,7 @@ Partial Class Resources
             Else
                 ViewState("SortOrder") = "ASC"
             End If
-            buildGridData(buildGridData())
+            buildGridData(getGridData())
         Catch ex As Exception
 
         End Try

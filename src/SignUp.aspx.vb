@@ -78,18 +78,18 @@ Partial Class SignUp
         Dim strEmailTemplate As String = String.Empty
         Dim vSqlString As String
         Dim vSubject As String = String.Empty
-        Dim rs2 As IDataReader
+        Dim rs As IDataReader
         Dim Sender As String = String.Empty
 
         vSqlString = String.Empty
         Try
             vSqlString = "SELECT * FROM tbl_Master_EmailFormat WHERE [Name]='Recover Password' AND [DelFlg]=False"
-            rs2 = DB.GetRS(vSqlString)
-            rs2.Read()
-            strEmailTemplate = DB.RSField(rs2, "Body")
-            vSubject = DB.RSField(rs2, "Subject")
-            Sender = DB.RSField(rs2, "Sender")
-            rs2.Close()
+            rs = DB.GetRS(vSqlString)
+            rs.Read()
+            strEmailTemplate = DB.RSField(rs, "Body")
+            vSubject = DB.RSField(rs, "Subject")
+            Sender = DB.RSField(rs, "Sender")
+            rs.Close()
             Sender = MarketingLogic.getMailFrom()
             strEmailTemplate = MarketingLogic.ParseEmailFormat(strEmailTemplate, "[__USERID]", email)
             strEmailTemplate = MarketingLogic.ParseEmailFormat(strEmailTemplate, "[__PWD]", Password)

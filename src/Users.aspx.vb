@@ -49,8 +49,8 @@ Partial Public Class Users
         ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", jscript.ToString(), True)
     End Sub
     Protected Sub ValidateEmail(ByVal source As Object, ByVal args As ServerValidateEventArgs)
-        Dim amIBooked As Boolean = CheckExistingEmail(args.Value)
-        If amIBooked = True Then
+        Dim exEmail As Boolean = CheckExistingEmail(args.Value)
+        If exEmail = True Then
             args.IsValid = False
         Else
             args.IsValid = True
