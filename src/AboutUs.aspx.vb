@@ -39,19 +39,17 @@ Partial Public Class AboutUs
             Dim rs As IDataReader = DB.GetRS(strSQL)
             ' Only the first matching row is used; with no row the literal stays empty.
             If rs.Read() Then
-                Dim strImage1 As String = String.Empty
                 ' An icon is shown only when both Icon and IconSize are set and IconSize is one of
                 ' the three sizes below; any other size yields the description alone.
                 If rs("Icon").ToString() <> "" AndAlso rs("IconSize").ToString() <> "" Then
                     Select Case rs("IconSize").ToString()
                         Case "16x16"
-                            strImage1 = String.Format("<img src=""{0}"" width=""16"" height=""16"" /> <br/>", DB.RSField(rs, "Icon"))
+                            strImage = String.Format("<img src=""{0}"" width=""16"" height=""16"" /> <br/>", DB.RSField(rs, "Icon"))
                         Case "24x24"
-                            strImage1 = String.Format("<img src=""{0}"" width=""24"" height=""24"" /> <br/>", DB.RSField(rs, "Icon"))
+                            strImage = String.Format("<img src=""{0}"" width=""24"" height=""24"" /> <br/>", DB.RSField(rs, "Icon"))
                         Case "48x48"
-                            strImage1 = String.Format("<img src=""{0}"" width=""48"" height=""48"" /> <br/>", DB.RSField(rs, "Icon"))
+                            strImage = String.Format("<img src=""{0}"" width=""48"" height=""48"" /> <br/>", DB.RSField(rs, "Icon"))
                     End Select
-                    strImage = strImage1
                 End If
                 ltrDescription.Text = IIf(strImage <> "", strImage & DB.RSField(rs, "Description"), DB.RSField(rs, "Description"))
             End If

@@ -170,7 +170,6 @@ Partial Class Client
         Dim ValidFN As Boolean = False
         Dim ValidLN As Boolean = False
         Dim ValidEmail As Boolean = False
-        Dim ValidMobile As Boolean = False
         Try
             Page.Validate()
             If Page.IsValid Then

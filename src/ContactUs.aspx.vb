@@ -28,24 +28,21 @@ Partial Public Class ContactUs
     Protected Sub getPageDetails()
         Dim strSql As String = String.Empty
         Dim reader As IDataReader
-        Dim strIcon As String
         Dim strIconHTML As String = String.Empty
         Try
             strSql = "SELECT Description,Icon,IconSize FROM tbl_Master_StaticPage WHERE DelFlg=False AND Name = 'ContactUs'"
             reader = GetRS(strSql)
             If reader.Read Then
-                strIcon = String.Empty
                 If reader("Icon").ToString <> "" AndAlso reader("IconSize").ToString <> "" Then
                     Dim strIconSize As String = reader("IconSize").ToString
                     Select Case strIconSize
                         Case "16x16"
-                            strIcon = String.Format("<img src=""{0}"" width=""16"" height=""16"" /> <br/>", DB.RSField(reader, "Icon"))
+                            strIconHTML = String.Format("<img src=""{0}"" width=""16"" height=""16"" /> <br/>", DB.RSField(reader, "Icon"))
                         Case "24x24"
-                            strIcon = String.Format("<img src=""{0}"" width=""24"" height=""24"" /> <br/>", DB.RSField(reader, "Icon"))
+                            strIconHTML = String.Format("<img src=""{0}"" width=""24"" height=""24"" /> <br/>", DB.RSField(reader, "Icon"))
                         Case "48x48"
-                            strIcon = String.Format("<img src=""{0}"" width=""48"" height=""48"" /> <br/>", DB.RSField(reader, "Icon"))
+                            strIconHTML = String.Format("<img src=""{0}"" width=""48"" height=""48"" /> <br/>", DB.RSField(reader, "Icon"))
                     End Select
-                    strIconHTML = strIcon
                 End If
                 ltrDescription.Text = IIf(strIconHTML <> "", strIconHTML & DB.RSField(reader, "Description"), DB.RSField(reader, "Description"))
             End If

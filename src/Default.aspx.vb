@@ -60,17 +60,15 @@ Partial Class _Default
             strSQL = "SELECT * FROM tbl_Master_StaticPage WHERE DelFlg=False AND [Name]='Home'"
             Dim rsData As IDataReader = DB.GetRS(strSQL)
             If rsData.Read Then
-                Dim str As String = String.Empty
                 If Not rsData("Icon").ToString() = "" AndAlso Not rsData("IconSize").ToString = "" Then
                     Select Case rsData("IconSize").ToString()
                         Case "16x16"
-                            str = String.Format("<img src=""{0}"" width=""16"" height=""16"" /> <br/>", DB.RSField(rsData, "Icon"))
+                            strIcon = String.Format("<img src=""{0}"" width=""16"" height=""16"" /> <br/>", DB.RSField(rsData, "Icon"))
                         Case "24x24"
-                            str = String.Format("<img src=""{0}"" width=""24"" height=""24"" /> <br/>", DB.RSField(rsData, "Icon"))
+                            strIcon = String.Format("<img src=""{0}"" width=""24"" height=""24"" /> <br/>", DB.RSField(rsData, "Icon"))
                         Case "48x48"
-                            str = String.Format("<img src=""{0}"" width=""48"" height=""48"" /> <br/>", DB.RSField(rsData, "Icon"))
+                            strIcon = String.Format("<img src=""{0}"" width=""48"" height=""48"" /> <br/>", DB.RSField(rsData, "Icon"))
                     End Select
-                    strIcon = str
                 End If
                 ltrDescription.Text = IIf(Not strIcon = "", strIcon + DB.RSField(rsData, "Description"), DB.RSField(rsData, "Description"))
             End If

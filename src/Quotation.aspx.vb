@@ -116,7 +116,6 @@ Partial Public Class Quotation
                 Exit Sub
             End If
             Dim attString As String = String.Empty
-            Dim fileName As String = String.Empty
             Dim path As String = String.Empty
             ' ContentLength is in bytes, so files of 512000 bytes or more, like empty slots, are
             ' skipped without notice.

@@ -35,9 +35,9 @@ Partial Class Resources
 
     Private Sub aMsgBox(strMsg As String, Optional ByVal strReturnURL As String = "")
         Dim sScript As New StringBuilder
-        sScript.Append("alert(" + "'" + strMsg + "');")
+        sScript.Append("alert('" + strMsg + "');")
         If strReturnURL <> "" Then
-            sScript.Append("window.location=" + "" + "'" + strReturnURL + "';")
+            sScript.Append("window.location='" + strReturnURL + "';")
         End If
         ScriptManager.RegisterStartupScript(Me, Me.GetType(), "show", sScript.ToString(), True)
     End Sub
@@ -73,7 +73,7 @@ Partial Class Resources
 
     End Sub
     Protected Sub resultFilter()
-        Dim selectSQL As String = Me.selectSQL + ""
+        Dim selectSQL As String = Me.selectSQL
         Dim whereClause As String = String.Empty
 
         Try

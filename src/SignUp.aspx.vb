@@ -81,7 +81,6 @@ Partial Class SignUp
         Dim rs As IDataReader
         Dim Sender As String = String.Empty
 
-        vSqlString = String.Empty
         Try
             vSqlString = "SELECT * FROM tbl_Master_EmailFormat WHERE [Name]='Recover Password' AND [DelFlg]=False"
             rs = DB.GetRS(vSqlString)

@@ -142,7 +142,6 @@ Partial Public Class StaticPage
     End Sub
     Protected Sub btnSubmit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSubmit.Click
         Dim sSql As String = String.Empty
-        Dim FileName As String = String.Empty
         Dim savePath As String = String.Empty
         Dim FileNameseo As String = String.Empty
         Try

@@ -37,7 +37,7 @@ Partial Class UC_ToDoList
             ' throws and the grid stays unbound.
             strSQLMain = " SELECT LS.ClientID,LS.LogID,CL.FirstName,CL.LastName,CL.PhoneNo,CL.CreatedDt,LS.CallOn AS CallOn, LS.CreatedDt AS AssignDate  " &
                          "FROM tblClientListing AS LS ,tblClient AS CL  " &
-                         "WHERE LS.ClientID = CL.ClientID AND LS.OverHanded=False AND LS.Status=False AND LS.OperatorID=" & Long.Parse(UserID).ToString() & ""
+                         "WHERE LS.ClientID = CL.ClientID AND LS.OverHanded=False AND LS.Status=False AND LS.OperatorID=" & Long.Parse(UserID).ToString()
 
             gMain.DataSource = DB.GetDS(strSQLMain, False)
             gMain.DataBind()

@@ -51,7 +51,6 @@ Public Class OurClient
     Protected Sub getClientDetails()
         Dim sql As String = String.Empty
         Dim img As String = String.Empty
-        img = String.Empty
         Try
             Dim dr As IDataReader
             sql = "SELECT ClientID,Name,Description,LogoURL FROM tblOurClient WHERE DelFlg=False"
