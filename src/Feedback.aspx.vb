@@ -41,10 +41,10 @@ Partial Public Class Feedback
         Dim strSQlInsert As String = String.Empty
 
         Try
-            If Trim(txtFirstName.Text).Length = "0" And Trim(txtLastName.Text).Length = "0" And Trim(txtCompName.Text).Length = "0" Then
+            If Trim(txtFirstName.Text).Length = 0 And Trim(txtLastName.Text).Length = 0 And Trim(txtCompName.Text).Length = 0 Then
                 aMsgBox("You should provide either first name and Last name or company name.")
                 Exit Sub
-            ElseIf Trim(txtCompName.Text).Length = "0" And (Trim(txtFirstName.Text).Length = "0" Or Trim(txtLastName.Text).Length = "0") Then
+            ElseIf Trim(txtCompName.Text).Length = 0 And (Trim(txtFirstName.Text).Length = 0 Or Trim(txtLastName.Text).Length = 0) Then
                 aMsgBox("You should provide either first name and Last name or company name.")
                 Exit Sub
             ElseIf txtComment.Value.Length > 1024 Then
